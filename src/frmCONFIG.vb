@@ -163,7 +163,7 @@ Public Class frmCONFIG
             chkPADRAO_PORTA.Checked = True
         End If
 
-        cboTIPO_REDE.SelectedValue = Gerais.TipoRede
+        cboTIPO_REDE.SelectedValue = CByte(Gerais.TipoRede)
 
 
         chkPADRAO_CHAVE_COMU.Checked = Gerais.ChaveComuPadrao
@@ -208,7 +208,7 @@ Public Class frmCONFIG
         ' This must run before the badge format is restored. Changing the model fires
         ' cboModelo_SelectedIndexChanged, which rebuilds cboPADRAO_CRACHA and resets it to index
         ' 0, so a format set earlier would be lost.
-        cboModelo.SelectedValue = Gerais.Modelo
+        cboModelo.SelectedValue = CByte(Gerais.Modelo)
 
         If CByte(cboModelo.SelectedValue) = 1 Or CByte(cboModelo.SelectedValue) = 2 Then
             chkENVIO_USB.Visible = True

@@ -25,16 +25,16 @@ Partial Class frmENVIAR
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmENVIAR))
         Me.PictureBox1 = New System.Windows.Forms.PictureBox()
         Me.Label1 = New System.Windows.Forms.Label()
-        Me.pnlPROCESSANDO = New Galnelia.ControlsNet.secPANEL()
+        Me.pnlPROCESSANDO = New Secullum.ControlsNet.secPANEL()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.prbPROGRESSO = New System.Windows.Forms.ProgressBar()
-        Me.pnlFUNDO = New Galnelia.ControlsNet.secPANEL()
+        Me.pnlFUNDO = New Secullum.ControlsNet.secPANEL()
         Me.lnkENVIAR = New System.Windows.Forms.LinkLabel()
         Me.lnkDATA_HORA = New System.Windows.Forms.LinkLabel()
-        Me.btnFECHAR = New Galnelia.ControlsNet.secBOTAO()
-        Me.pnlTIPO_ENVIO = New Galnelia.ControlsNet.secPANEL()
-        Me.btnTIPO_ENVIO_OK = New Galnelia.ControlsNet.secBOTAO()
-        Me.btnTIPO_ENVIO_FECHAR = New Galnelia.ControlsNet.secBOTAO()
+        Me.btnFECHAR = New Secullum.ControlsNet.secBOTAO()
+        Me.pnlTIPO_ENVIO = New Secullum.ControlsNet.secPANEL()
+        Me.btnTIPO_ENVIO_OK = New Secullum.ControlsNet.secBOTAO()
+        Me.btnTIPO_ENVIO_FECHAR = New Secullum.ControlsNet.secBOTAO()
         Me.optARQUIVO = New System.Windows.Forms.RadioButton()
         Me.optTCP_IP = New System.Windows.Forms.RadioButton()
         Me.Label3 = New System.Windows.Forms.Label()
@@ -240,17 +240,17 @@ Partial Class frmENVIAR
     End Sub
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents pnlPROCESSANDO As Galnelia.ControlsNet.secPANEL
+    Friend WithEvents pnlPROCESSANDO As Secullum.ControlsNet.secPANEL
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents prbPROGRESSO As System.Windows.Forms.ProgressBar
-    Friend WithEvents pnlFUNDO As Galnelia.ControlsNet.secPANEL
-    Friend WithEvents btnFECHAR As Galnelia.ControlsNet.secBOTAO
+    Friend WithEvents pnlFUNDO As Secullum.ControlsNet.secPANEL
+    Friend WithEvents btnFECHAR As Secullum.ControlsNet.secBOTAO
     Friend WithEvents lnkENVIAR As System.Windows.Forms.LinkLabel
     Friend WithEvents lnkDATA_HORA As System.Windows.Forms.LinkLabel
-    Friend WithEvents pnlTIPO_ENVIO As Galnelia.ControlsNet.secPANEL
+    Friend WithEvents pnlTIPO_ENVIO As Secullum.ControlsNet.secPANEL
     Friend WithEvents optARQUIVO As System.Windows.Forms.RadioButton
     Friend WithEvents optTCP_IP As System.Windows.Forms.RadioButton
     Friend WithEvents Label3 As System.Windows.Forms.Label
-    Friend WithEvents btnTIPO_ENVIO_OK As Galnelia.ControlsNet.secBOTAO
-    Friend WithEvents btnTIPO_ENVIO_FECHAR As Galnelia.ControlsNet.secBOTAO
+    Friend WithEvents btnTIPO_ENVIO_OK As Secullum.ControlsNet.secBOTAO
+    Friend WithEvents btnTIPO_ENVIO_FECHAR As Secullum.ControlsNet.secBOTAO
 End Class

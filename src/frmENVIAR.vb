@@ -793,7 +793,7 @@ Public Class frmENVIAR
     ''' failure only shows a message, and the caller goes on.
     ''' </summary>
     Private Sub ConfigurarAjusteBiometrico()
-        If (Gerais.configuracoesBiometriaInner.BiometriaSelecionada = Gerais.BiometriaSelecionada.TNitgen) Then
+        If (Gerais.configuracoesBiometriaInner.BiometriaSelecionada = Gerais.TipoBiometria.Nitgen) Then
             If (m_repRepPlus.DefinirAjusteBiometricoNitgen(Gerais.configuracoesBiometriaInner.CapturaAdaptativa, Gerais.configuracoesBiometriaInner.FiltroDigitalLatente, Gerais.configuracoesBiometriaInner.Identificacao,
                                                              Gerais.configuracoesBiometriaInner.Verificacao, Gerais.configuracoesBiometriaInner.TimeOut, Gerais.configuracoesBiometriaInner.Lfd) <> 0) Then
                 Gerais.Mensagem("Erro ao enviar configurações de biometria.", MsgBoxStyle.Critical)
@@ -806,7 +806,7 @@ Public Class frmENVIAR
     End Sub
 
     Private Sub ConfigurarAjusteBiometricoV5()
-        If (Gerais.configuracoesBiometriaInner.BiometriaSelecionada = Gerais.BiometriaSelecionada.TNitgen) Then
+        If (Gerais.configuracoesBiometriaInner.BiometriaSelecionada = Gerais.TipoBiometria.Nitgen) Then
             If (m_innerRepPlusV5.DefinirAjusteBiometricoLFD(Gerais.configuracoesBiometriaInner.CapturaAdaptativa, Gerais.configuracoesBiometriaInner.FiltroDigitalLatente, Gerais.configuracoesBiometriaInner.Identificacao,
                                                              Gerais.configuracoesBiometriaInner.Verificacao, Gerais.configuracoesBiometriaInner.TimeOut, Gerais.configuracoesBiometriaInner.Lfd) <> 0) Then
                 Gerais.Mensagem("Erro ao enviar configurações de biometria.", MsgBoxStyle.Critical)
@@ -819,7 +819,7 @@ Public Class frmENVIAR
     End Sub
 
     Private Sub ConfigurarAjusteBiometricoInnerPonto4()
-        If (Gerais.configuracoesBiometriaInner.BiometriaSelecionada = Gerais.BiometriaSelecionada.TNitgen) Then
+        If (Gerais.configuracoesBiometriaInner.BiometriaSelecionada = Gerais.TipoBiometria.Nitgen) Then
             If (m_innerPonto4.DefinirAjusteBiometricoNitgen(Gerais.configuracoesBiometriaInner.CapturaAdaptativa, Gerais.configuracoesBiometriaInner.FiltroDigitalLatente, Gerais.configuracoesBiometriaInner.Identificacao,
                                                              Gerais.configuracoesBiometriaInner.Verificacao, Gerais.configuracoesBiometriaInner.TimeOut, Gerais.configuracoesBiometriaInner.Lfd) <> 0) Then
                 Gerais.Mensagem("Erro ao enviar configurações de biometria.", MsgBoxStyle.Critical)
@@ -1002,7 +1002,7 @@ Public Class frmENVIAR
         ' Any other positive code repeats after 300 ms, with no limit on attempts.
         While result > 0
             If result = 1 Then
-                modPRINCIPAL.Mensagem("Erro ao ler informações do equipamento, verifique as conexões de rede", MsgBoxStyle.Critical)
+                Gerais.Mensagem("Erro ao ler informações do equipamento, verifique as conexões de rede", MsgBoxStyle.Critical)
                 Return False
             End If
             System.Threading.Thread.Sleep(300)
@@ -1014,7 +1014,7 @@ Public Class frmENVIAR
         ' "5.0" or an empty version is refused as a V5 device.
         If (String.IsNullOrEmpty(versaoFirmware) OrElse versaoFirmware.Substring(0, 1) >= "5") Then
             'Mensagem de modelo incorreto
-            modPRINCIPAL.Mensagem("Modelo incorreto: Selecione o modelo Inner Rep Plus V5", MsgBoxStyle.Exclamation)
+            Gerais.Mensagem("Modelo incorreto: Selecione o modelo Inner Rep Plus V5", MsgBoxStyle.Exclamation)
             Return False
         End If
         Return True
@@ -1043,7 +1043,7 @@ Public Class frmENVIAR
         Dim result = m_innerPonto4.SolicitarInformacoesRep()
         While result > 0
             If result = 1 Then
-                modPRINCIPAL.Mensagem("Erro ao ler informações do equipamento, verifique as conexões de rede", MsgBoxStyle.Critical)
+                Gerais.Mensagem("Erro ao ler informações do equipamento, verifique as conexões de rede", MsgBoxStyle.Critical)
                 Return False
             End If
             System.Threading.Thread.Sleep(300)
@@ -1055,7 +1055,7 @@ Public Class frmENVIAR
         ' "5.0" or an empty version is refused, and the message points to the V5 model.
         If (String.IsNullOrEmpty(versaoFirmware) OrElse versaoFirmware.Substring(0, 1) >= "5") Then
             'Mensagem de modelo incorreto
-            modPRINCIPAL.Mensagem("Modelo incorreto: Selecione o modelo Inner Rep Plus V5", MsgBoxStyle.Exclamation)
+            Gerais.Mensagem("Modelo incorreto: Selecione o modelo Inner Rep Plus V5", MsgBoxStyle.Exclamation)
             Return False
         End If
         Return True

@@ -1,0 +1,41 @@
+' Stand-in for the clock maker's SDK: the Inner Rep Plus v5 biometric calls, keyed by CPF, on the
+' simulated clock (see RelogioSimulado.vb).
+Namespace Sdk_Inner_Rep
+
+    Partial Public Class InnerRepPlus_V5
+
+        Public Function SolicitarListaBioFuncionarios() As Integer
+            Return 0
+        End Function
+
+        Public Function IncluirCpfFuncionarioListaBio(cpf As String) As Integer
+            Return 0
+        End Function
+
+        Public Function IncluirFuncionarioListaBio(cpf As String, template As String) As Integer
+            Return 0
+        End Function
+
+        Public Function IncluirFuncionarioListaBioDuasDigitais(cpf As String, template1 As String, template2 As String) As Integer
+            Return 0
+        End Function
+
+        Public Function IncluirFuncionarioListaBioLC(cpf As String, template As String) As Integer
+            Return 0
+        End Function
+
+        Public Function IncluirFuncionarioListaBioLCDuasDigitais(cpf As String, template1 As String, template2 As String) As Integer
+            Return 0
+        End Function
+
+        Public Function EnviarListaBioFuncionarios() As Integer
+            Return 0
+        End Function
+
+        Public Function LerCPF() As String
+            Return ""
+        End Function
+
+    End Class
+
+End Namespace
