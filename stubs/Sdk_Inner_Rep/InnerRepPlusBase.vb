@@ -4,6 +4,9 @@ Namespace Sdk_Inner_Rep
 
     Partial Public MustInherit Class InnerRepPlusBase
 
+        ''' <summary>Set by DefinirParametrosComunicacao: the address given is this simulated clock's.</summary>
+        Protected Friend Conectado As Boolean
+
         Public Function DefinirPortaComunicacao(porta As Integer) As Integer
             Return 0
         End Function

@@ -4,6 +4,9 @@ Namespace Sdk_Inner_Rep
 
     Partial Public Class InnerRepSdk
 
+        ''' <summary>Set by DefineParametrosComunicacao: the address given is this simulated clock's.</summary>
+        Friend Conectado As Boolean
+
         Public Function DefinePortaComunicacao(porta As Integer) As Integer
             Return 0
         End Function
