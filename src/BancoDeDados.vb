@@ -5,8 +5,9 @@ Imports Secullum.DBA
 ''' </summary>
 Public Class BancoDeDados
 
+    ''' <summary>A connection to banco.db in the data folder (made from banco.sql).</summary>
     Public Function RetornaConexao() As IDBConnection
-        Throw New NotImplementedException()
+        Return New ConexaoSQLite(Gerais.AppPath & "banco.db")
     End Function
 
     Public Function RetornaTabela(sql As String) As DataTable
