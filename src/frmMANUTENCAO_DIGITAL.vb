@@ -630,8 +630,8 @@ Public Class frmMANUTENCAO_DIGITAL
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
-    ''' <remarks></remarks>
-    Private Sub dgvDIGITAIS_SISTEMA_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvDIGITAIS_SISTEMA.CellClick
+    ''' <remarks>On CellMouseUp, after the click's own selection: Mono raises CellClick before that selection, which then undid the grouping.</remarks>
+    Private Sub dgvDIGITAIS_SISTEMA_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles dgvDIGITAIS_SISTEMA.CellMouseUp
         AgruparLista(dgvDIGITAIS_SISTEMA, e.RowIndex)
     End Sub
 
