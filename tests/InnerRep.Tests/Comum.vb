@@ -45,4 +45,37 @@ Module Comum
         Return CType(info.GetValue(objeto), T)
     End Function
 
+    ''' <summary>
+    ''' Runs acao while a watcher answers every message box it shows (the code under test calls
+    ''' MsgBox directly in places), so that no test waits on a person: each box's text is
+    ''' recorded and it closes with resposta (OK by default), as if that button were pressed.
+    ''' </summary>
+    Function ResponderCaixas(acao As Action, Optional resposta As DialogResult = DialogResult.OK) As List(Of String)
+        Dim textos As New List(Of String)
+        Dim respondidas As New HashSet(Of Form)
+        Dim ativo As Boolean = True
+        Dim vigia As New Threading.Thread(
+            Sub()
+                Do While ativo
+                    Threading.Thread.Sleep(50)
+                    For Each caixa As Form In Application.OpenForms.Cast(Of Form).ToList()
+                        If caixa.GetType().Name <> "MessageBoxForm" OrElse Not caixa.IsHandleCreated OrElse Not respondidas.Add(caixa) Then Continue For
+                        SyncLock textos
+                            textos.Add(CStr(caixa.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(caixa)))
+                        End SyncLock
+                        caixa.BeginInvoke(Sub() caixa.DialogResult = resposta)
+                    Next
+                Loop
+            End Sub)
+        vigia.IsBackground = True
+        vigia.Start()
+        Try
+            acao()
+        Finally
+            ativo = False
+            vigia.Join()
+        End Try
+        Return textos
+    End Function
+
 End Module

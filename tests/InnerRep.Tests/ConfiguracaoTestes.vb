@@ -67,4 +67,27 @@ Public Class ConfiguracaoTestes
         Assert.Contains("01/01/2001", File.ReadAllText(pasta & "rep00001.ini"))
     End Sub
 
+    <Fact>
+    Sub ConcluirRecusaIpVazioECpfCurtoSemGravar()
+        Dim pasta = NovaPasta()
+        Gerais.AdicionarModelosEquipamentosComboBox = True
+
+        Using tela As New frmCONFIG
+            tela.Show()
+            Dim salvou As Boolean = True
+            Campo(Of TextBox)(tela, "txtIP").Text = ""
+            Assert.Equal({"Preencha o IP corretamente"}, ResponderCaixas(Sub() salvou = CBool(Chamar(tela, "SalvaDados"))))
+            Assert.False(salvou)
+
+            ' The Plus, v5 and Ponto 4 models need the responsible's 11-digit CPF.
+            Campo(Of TextBox)(tela, "txtIP").Text = "127.0.0.1"
+            Campo(Of ComboBox)(tela, "cboModelo").SelectedValue = CByte(Gerais.TModelo.InnerPonto4)
+            Campo(Of MaskedTextBox)(tela, "mskCPF").Text = "5299822"
+            Assert.Equal({"Preencha o cpf do responsável corretamente"}, ResponderCaixas(Sub() salvou = CBool(Chamar(tela, "SalvaDados"))))
+            Assert.False(salvou)
+        End Using
+
+        Assert.False(File.Exists(pasta & "rep00001.ini"))
+    End Sub
+
 End Class
