@@ -98,7 +98,7 @@ Public Class frmFUNCIONARIO_DIGITAIS
         End If
 
         ' Shared buffer for the capture templates, 498 bytes apart.
-        ReDim _template(1491)
+        ReDim _template(1493)
         _topdata = New TopData
 
         AjustarTela()
