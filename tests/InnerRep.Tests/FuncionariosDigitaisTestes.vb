@@ -100,6 +100,27 @@ Public Class FuncionariosDigitaisTestes
     End Sub
 
     <Fact>
+    Sub Manutencao_ApagarPerguntaEApagaSoAsDigitaisDoFuncionarioSelecionado()
+        TresFuncionarios()
+
+        Using tela As New frmMANUTENCAO_DIGITAL
+            tela.Show()
+            Dim grade = Campo(Of DataGridView)(tela, "dgvDIGITAIS_SISTEMA")
+            Clicar(grade, 0)
+
+            ' No keeps everything.
+            Dim caixas = ResponderCaixas(Sub() Chamar(tela, "btnAPAGAR_LOCAL_Click", Nothing, EventArgs.Empty), DialogResult.No)
+            Assert.Equal({"Deseja apagar as digitais selecionadas?"}, caixas)
+            Assert.Equal(4, Digitais().Rows.Count)
+
+            ResponderCaixas(Sub() Chamar(tela, "btnAPAGAR_LOCAL_Click", Nothing, EventArgs.Empty), DialogResult.Yes)
+            Assert.Equal({"102 - 1", "103 - 1"}, Digitais().Rows.Cast(Of DataRow).Select(Function(r) CStr(r("template_codigo"))).ToArray())
+            Assert.Equal("Bruno Lima A", Selecionados(grade))
+            Assert.Equal("1", Campo(Of Label)(tela, "lblT_LOCAL").Text)
+        End Using
+    End Sub
+
+    <Fact>
     Sub SalvarDigital_GravaNaChaveDoModeloComCodigoEType()
         NovaPasta()
         NovoBanco()
