@@ -394,6 +394,9 @@ Public Class frmFUNCIONARIO_DIGITAIS
             Next
 
             With dgvGRADE
+                ' Mono's grid makes no column for a byte() field, so template gets one by hand,
+                ' kept as column 0 across refreshes.
+                If Not .Columns.Contains("template") Then .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "template", .DataPropertyName = "template"})
                 .DataSource = dadosDigital
 
                 ' Columns 0 to 5 come from the query. Column 6 is the dedo_nome column added
