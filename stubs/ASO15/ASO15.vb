@@ -50,9 +50,10 @@ Public NotInheritable Class ASO15
         Return 0
     End Function
 
-    ''' <summary>Saves the last capture's image: a blank bitmap of the size asked.</summary>
+    ''' <summary>Saves the last capture's image: a blank (white) bitmap of the size asked.</summary>
     Public Shared Function SFEP_CurrentSaveBMP(caminho As String, largura As Integer, altura As Integer) As Integer
-        Using imagem As New System.Drawing.Bitmap(largura, altura)
+        Using imagem As New System.Drawing.Bitmap(largura, altura), pintura As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(imagem)
+            pintura.Clear(System.Drawing.Color.White)
             imagem.Save(caminho, System.Drawing.Imaging.ImageFormat.Bmp)
         End Using
         Return 0
