@@ -221,4 +221,28 @@ Public Class FuncionarioDigitaisTelaTestes
         End Using
     End Sub
 
+    <Fact>
+    Sub CancelarInterrompeAComunicacaoEDevolveATela()
+        Dim id = Ana()
+        IncluirDigital(PIS, 1, "ana1")
+        Gerais.IP = "127.0.0.1"
+        Gerais.CpfResponsavel = "52998224725"
+
+        Using form = Tela(id)
+            Clicar(form, "btnCOMUNICAR")
+            Clicar(form, "btnCOMU_OK")
+            ' Until the screen pumps its messages again, the clock's thread cannot hand the screen back.
+            Dim fio = Campo(Of Threading.Thread)(form, "_threadComunicacao")
+            Assert.True(fio.IsAlive)
+            Assert.True(Campo(Of Panel)(form, "pnlENVIA_DIGITAIS").Visible)
+            Assert.False(Campo(Of Button)(form, "btnCOMUNICAR").Enabled)
+
+            Clicar(form, "btnCANCELAR_COMU")
+            Assert.True(fio.Join(5000))
+            Assert.False(Campo(Of Panel)(form, "pnlENVIA_DIGITAIS").Visible)
+            Assert.True(Campo(Of Button)(form, "btnCOMUNICAR").Enabled)
+            Assert.Contains("Processo cancelado", Mensagens())
+        End Using
+    End Sub
+
 End Class
