@@ -1,38 +1,47 @@
 ' Stand-in for the clock maker's SDK: the biometric list that the Plus, Ponto 4 and v5 classes
-' share, on the simulated clock (see RelogioSimulado.vb).
+' share, on the simulated clock (see RelogioSimulado.vb and RelogioSimulado.Bio.vb).
 Namespace Sdk_Inner_Rep
 
     Partial Public MustInherit Class InnerRepPlusBase
 
+        ''' <summary>The templates of the Plus, Ponto 4 and v5 are keyed by the employee's document.</summary>
+        Friend ReadOnly ListaBio As New ListaBiometrica(0)
+
         Public Sub InicializarListaBio()
+            ListaBio.Limpar()
         End Sub
 
         Public Function SolicitarTemplatesListaBio() As Integer
-            Return 0
+            Return ListaBio.Receber(Conectado)
         End Function
 
         Public Function EnviarListaBioExclusao() As Integer
-            Return 0
+            Return ListaBio.Excluir(Conectado)
         End Function
 
         Public Function LerQtdeListaBio() As Integer
-            Return 0
+            Return ListaBio.Quantidade
         End Function
 
         Public Function LerPosicaoListaBio(posicao As Integer) As Integer
-            Return 0
+            Return ListaBio.DefinirPosicao(posicao)
         End Function
 
         Public Function LerResultadoBiometria() As Integer
-            Return 0
+            Return ListaBio.Atual.Resultado
         End Function
 
         Public Function LerTemplate() As String
-            Return ""
+            Return ListaBio.Atual.Template1
         End Function
 
         Public Function LerTemplate2() As String
-            Return ""
+            Return ListaBio.Atual.Template2
+        End Function
+
+        ''' <summary>A send of the list, with the reader type the clock has.</summary>
+        Friend Function EnviarListaBio() As Integer
+            Return ListaBio.Enviar(Conectado, LerModeloBiometrico() = "LC")
         End Function
 
     End Class
