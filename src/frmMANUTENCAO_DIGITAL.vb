@@ -622,6 +622,7 @@ Public Class frmMANUTENCAO_DIGITAL
                                        ByVal e As System.EventArgs) Handles btnCANCELAR_COMU.Click
 
         btnCANCELAR_COMU.Enabled = False
+        m_topdata.Cancelou = True
 
     End Sub
 
