@@ -1,5 +1,5 @@
 ' Stand-in for the clock maker's SDK: the biometric list that the Plus, Ponto 4 and v5 classes
-' share, on the simulated clock (see RelogioSimulado.vb and RelogioSimulado.Bio.vb).
+' share, on the simulated clock (see RelogioSimulado.Bio.vb).
 Namespace Sdk_Inner_Rep
 
     Partial Public MustInherit Class InnerRepPlusBase
@@ -37,11 +37,6 @@ Namespace Sdk_Inner_Rep
 
         Public Function LerTemplate2() As String
             Return ListaBio.Atual.Template2
-        End Function
-
-        ''' <summary>A send of the list, with the reader type the clock has.</summary>
-        Friend Function EnviarListaBio() As Integer
-            Return ListaBio.Enviar(Conectado, LerModeloBiometrico() = "LC")
         End Function
 
     End Class

@@ -9,7 +9,7 @@ Namespace Sdk_Inner_Rep
         End Function
 
         Public Function IncluirPisEmpregadoListaBio(pis As String) As Integer
-            Return ListaBio.Incluir(pis, "", "", False)
+            Return ListaBio.Incluir(pis, "", "", Nothing)
         End Function
 
         Public Function IncluirEmpregadoListaBio(pis As String, template As String) As Integer
@@ -29,7 +29,7 @@ Namespace Sdk_Inner_Rep
         End Function
 
         Public Function EnviarListaBioEmpregados() As Integer
-            Return EnviarListaBio()
+            Return ListaBio.Enviar(Conectado)
         End Function
 
         Public Function LerPis() As String

@@ -9,7 +9,7 @@ Namespace Sdk_Inner_Rep
         End Function
 
         Public Function IncluirCpfFuncionarioListaBio(cpf As String) As Integer
-            Return ListaBio.Incluir(cpf, "", "", False)
+            Return ListaBio.Incluir(cpf, "", "", Nothing)
         End Function
 
         Public Function IncluirFuncionarioListaBio(cpf As String, template As String) As Integer
@@ -29,7 +29,7 @@ Namespace Sdk_Inner_Rep
         End Function
 
         Public Function EnviarListaBioFuncionarios() As Integer
-            Return EnviarListaBio()
+            Return ListaBio.Enviar(Conectado)
         End Function
 
         Public Function LerCPF() As String

@@ -16,11 +16,11 @@ Namespace Sdk_Inner_Rep
         End Sub
 
         Public Function IncluiUsuarioListaBio(id As String, template1 As String, template2 As String) As Integer
-            Return ListaBio.Incluir(id, template1, template2, False)
+            Return ListaBio.Incluir(id, template1, template2, Nothing)
         End Function
 
         Public Function IncluiIdUsuarioNaListaBio(id As String) As Integer
-            Return ListaBio.Incluir(id, "", "", False)
+            Return ListaBio.Incluir(id, "", "", Nothing)
         End Function
 
         ''' <summary>(1) sends the list, (2) receives its keys' templates, (3) deletes them, (4) lists
@@ -28,7 +28,7 @@ Namespace Sdk_Inner_Rep
         Public Function GerenciamentoBio(operacao As Integer) As Integer
             Select Case operacao
                 Case 1
-                    Return ListaBio.Enviar(Conectado, False)
+                    Return ListaBio.Enviar(Conectado)
                 Case 2
                     Return ListaBio.Receber(Conectado)
                 Case 3

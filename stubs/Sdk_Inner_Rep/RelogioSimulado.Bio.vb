@@ -14,7 +14,9 @@ Namespace Sdk_Inner_Rep
             Public Chave As String
             Public Template1 As String
             Public Template2 As String
-            Public LC As Boolean
+            ''' <summary>The template format sent: LC, Nitgen (False), or Nothing when the call has
+            ''' no choice of format (Inner Rep).</summary>
+            Public LC As Boolean?
             Public Resultado As Integer
         End Class
 
@@ -43,24 +45,26 @@ Namespace Sdk_Inner_Rep
         End Sub
 
         ''' <summary>Adds one entry; one template alone is kept for both fingers.</summary>
-        Function Incluir(chave As String, template1 As String, template2 As String, lc As Boolean) As Integer
+        Function Incluir(chave As String, template1 As String, template2 As String, lc As Boolean?) As Integer
             m_itens.Add(New Item With {.Chave = chave, .Template1 = template1, .Template2 = If(template2, template1), .LC = lc})
             Return 0
         End Function
 
         ''' <summary>
         ''' One poll of a send: 2 while the clock still works, then 0 with a result per entry: 1
-        ''' stored, 3 a template the clock's reader cannot use, 4 the key already holds templates, 5
-        ''' the key is no employee of the clock. 1 when the clock is out of reach.
+        ''' stored, 3 a template in the format the clock's reader (leitor= in informacoes.txt) cannot
+        ''' use, 4 the key already holds templates, 5 the key is no employee of the clock. 1 when the
+        ''' clock is out of reach.
         ''' </summary>
-        Function Enviar(conectado As Boolean, leitorLC As Boolean) As Integer
+        Function Enviar(conectado As Boolean) As Integer
             Return Processar(conectado,
                 Sub(guardadas)
+                    Dim leitorLC As Boolean = RelogioSimulado.Ler("informacoes.txt").Any(Function(l) l.Replace(" ", "").ToUpper() = "LEITOR=LC")
                     For Each item In m_itens
                         Dim chave As String = ChaveDoEmpregado(item.Chave)
                         If chave Is Nothing Then
                             item.Resultado = 5
-                        ElseIf item.LC <> leitorLC Then
+                        ElseIf item.LC.HasValue AndAlso item.LC.Value <> leitorLC Then
                             item.Resultado = 3
                         ElseIf guardadas.Any(Function(g) Numero(g.Chave) = Numero(chave)) Then
                             item.Resultado = 4
@@ -145,13 +149,14 @@ Namespace Sdk_Inner_Rep
         End Function
 
         ''' <summary>The key of the clock's employee with this key, compared as a number (masks and
-        ''' leading zeros aside); Nothing when the clock holds no such employee.</summary>
+        ''' leading zeros aside): the 11-digit document as held, or the identifier's number;
+        ''' Nothing when the clock holds no such employee.</summary>
         Private Function ChaveDoEmpregado(chave As String) As String
             Dim procurado As String = Numero(chave)
             If procurado = "" Then Return Nothing
             For Each linha In RelogioSimulado.Ler("empregados.txt")
                 Dim campos = linha.Split(";"c)
-                If campos.Length > m_campoChave AndAlso Numero(campos(m_campoChave)) = procurado Then Return campos(m_campoChave)
+                If campos.Length > m_campoChave AndAlso Numero(campos(m_campoChave)) = procurado Then Return If(m_campoChave = 0, campos(0), procurado)
             Next
             Return Nothing
         End Function
