@@ -1,7 +1,9 @@
 ' Stand-in for the clock maker's SDK: the biometric list that every class of the SDK fills, sends
 ' and reads back, on the simulated clock (see RelogioSimulado.vb). The clock keeps its templates in
 ' the memory file biometrias.txt, one employee a line: key;template1;template2 (templates are hex
-' text). The key is the employee's as the clock holds it in empregados.txt.
+' text). The key is the employee's in empregados.txt: the 11-digit document (PIS or CPF) as held,
+' or the identifier's number (Inner Rep); keys given to the clock are compared as numbers. A send
+' or delete takes the clock MS_POR_DIGITAL per entry, and its polls answer 2 until then.
 Namespace Sdk_Inner_Rep
 
     ''' <summary>
