@@ -7,6 +7,15 @@ Namespace Sdk_Inner_Rep
         ''' <summary>Set by DefineParametrosComunicacao: the address given is this simulated clock's.</summary>
         Friend Conectado As Boolean
 
+        ''' <summary>What the Configura*/Inclui* calls hold until EnviaConfiguracoes stores it.</summary>
+        Private m_empregador As New Dictionary(Of String, String)
+        Private m_configuracoes As New Dictionary(Of String, String)
+        Private m_empregados As New List(Of String())
+        Private m_tlm As String()
+
+        Private m_registro As String = ""
+        Private m_status As Integer
+
         Public Function DefinePortaComunicacao(porta As Integer) As Integer
             Return 0
         End Function
@@ -16,59 +25,87 @@ Namespace Sdk_Inner_Rep
         End Function
 
         Public Function DefineParametrosComunicacao(ip As String, chave As String, Optional desativarIcmp As Integer = 0) As Integer
+            Conectado = RelogioSimulado.Alcancavel(ip)
             Return 0
         End Function
 
         Public Function DefinirArquivoTLM(caminho As String) As Integer
-            Return 0
+            Return RelogioSimulado.LerArquivoTLM(caminho, m_tlm)
         End Function
 
         Public Function EnviarArquivoTLM() As Integer
+            If Not Conectado OrElse m_tlm Is Nothing Then Return 1
+            RelogioSimulado.Gravar("tlm.txt", m_tlm)
             Return 0
         End Function
 
         Public Function ConfiguraEmpregador(razaoSocial As String, cnpj As String, cei As String, tipoIdentificador As Integer) As Integer
+            m_empregador("tipo_identificador") = tipoIdentificador.ToString
+            m_empregador("cnpj") = cnpj
+            m_empregador("cei") = cei
+            m_empregador("razao_social") = razaoSocial
             Return 0
         End Function
 
         Public Sub LimpaListaEmpregados()
+            m_empregados.Clear()
         End Sub
 
+        ''' <summary>The keyboard flag is kept by the clock only as a way to punch: it is not stored.</summary>
         Public Function IncluiEmpregadoLista(nome As String, pis As String, cartao As String, nomeExibicao As String, usaTeclado As Boolean,
                                              senha As String, usaBiometria As Boolean) As Integer
-            Return 0
+            Return RelogioSimulado.IncluirEmpregado(m_empregados, nome, pis, cartao, nomeExibicao, senha, usaBiometria)
         End Function
 
         Public Function ConfiguraInnerRep(local As String, senhaComunicacao As String, senhaRelogio As String, senhaBiometria As String, formatoCartao As String) As Integer
+            m_empregador("local") = local
+            m_configuracoes("senha_comunicacao") = senhaComunicacao
+            m_configuracoes("senha_relogio") = senhaRelogio
+            m_configuracoes("senha_biometria") = senhaBiometria
+            m_configuracoes("formato_cartao") = formatoCartao
             Return 0
         End Function
 
         Public Function ConfiguraHorarioVerao(diaIni As Integer, mesIni As Integer, anoIni As Integer, horaIni As Integer, minutoIni As Integer,
                                               diaFim As Integer, mesFim As Integer, anoFim As Integer, horaFim As Integer, minutoFim As Integer) As Integer
+            m_configuracoes("horario_verao") = String.Format("{0:00}/{1:00}/{2:00} {3:00}:{4:00} a {5:00}/{6:00}/{7:00} {8:00}:{9:00}",
+                                                             diaIni, mesIni, anoIni, horaIni, minutoIni, diaFim, mesFim, anoFim, horaFim, minutoFim)
             Return 0
         End Function
 
+        ''' <summary>Stores the employer, the complete list of employees (replacing the clock's) and the settings.</summary>
         Public Function EnviaConfiguracoes() As Integer
+            If Not Conectado Then Return 1
+            RelogioSimulado.GuardarValores("empregador.txt", RelogioSimulado.EmpregadorMaiusculo(m_empregador))
+            RelogioSimulado.Gravar("empregados.txt", RelogioSimulado.LinhasEmpregados(m_empregados))
+            RelogioSimulado.GuardarValores("configuracoes.txt", m_configuracoes)
             Return 0
         End Function
 
         Public Function EnviaRelogio() As Integer
+            If Not Conectado Then Return 1
+            RelogioSimulado.GravarDataHora()
             Return 0
         End Function
 
+        ''' <summary>Looks up record nsr; refused (1) out of reach. Status 2 with the record, 4 when there is none.</summary>
         Public Function SolicitaRegistroDoNsr(nsr As Integer) As Integer
+            If Not Conectado Then Return 1
+            m_registro = RelogioSimulado.RegistroAfd(nsr)
+            m_status = If(m_registro Is Nothing, 4, 2)
             Return 0
         End Function
 
         Public Function RecebeStatusLeitura() As Integer
-            Return 4
+            Return m_status
         End Function
 
         Public Function LeLinhaDoRegistro() As String
-            Return ""
+            Return If(m_registro, "")
         End Function
 
         Public Sub FinalizaLeitura()
+            m_status = 0
         End Sub
 
     End Class
