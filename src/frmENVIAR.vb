@@ -483,6 +483,9 @@ Public Class frmENVIAR
                             RetornoCMD = m_innerRepPlusV5.EnviarListaCompletaFuncionarios()
                         Case Gerais.TModelo.InnerPonto4
                             RetornoCMD = m_innerPonto4.EnviarListaCompletaEmpregados()
+                        Case Else
+                            ' The Inner Rep list goes with EnviaConfiguracoes below.
+                            RetornoCMD = 0
                     End Select
 
                     If (RetornoCMD <> 0) Then
