@@ -681,8 +681,8 @@ Public Class frmENVIAR
 
 
                 ' Reached only after every step succeeded. Rejected employees are shown before the
-                ' final message.
-                If janela_rejeitados.TemRejeitados Then
+                ' final message, except in silent mode, where no window may wait on anyone.
+                If janela_rejeitados.TemRejeitados AndAlso Not Gerais.Silence Then
                     janela_rejeitados.ShowDialog()
                 End If
 
