@@ -58,29 +58,32 @@ Public Class ColetaTestes
         Next
     End Sub
 
-    <Fact>
-    Sub ReceberDoConfigLeOTipoDeLeitorDoRelogioEMostraSeusPadroes()
-        NovoRelogio(Gerais.TModelo.InnerRepPlus)
+    <Theory>
+    <InlineData(Gerais.TModelo.InnerRepPlus)>
+    <InlineData(Gerais.TModelo.InnerRepPlusV5)>
+    <InlineData(Gerais.TModelo.InnerPonto4)>
+    Sub ReceberDoConfigLeOTipoDeLeitorDoRelogioEMostraSeusPadroes(modelo As Gerais.TModelo)
+        NovoRelogio(modelo)
+        Gerais.AdicionarModelosEquipamentosComboBox = True
         Gerais.configuracoesBiometriaInner.BiometriaSelecionada = Gerais.TipoBiometria.Nitgen
         Gerais.configuracoesBiometriaInner.Identificacao = 7
-        GravarMemoria("informacoes.txt", "firmware=4.1.7", "leitor=LC")
+        GravarMemoria("informacoes.txt", "leitor=LC")
 
         Using tela As New frmCONFIG
             tela.Show()
-            Assert.True(CBool(Chamar(tela, "LerTipoBiometria")))
-            Chamar(tela, "CarregaDados")
+            Dim receber = Sub() Chamar(tela, "btnRECEBER_Click", Nothing, EventArgs.Empty)
+            Assert.Equal({"Configurações recebidas com êxito"}, ResponderCaixas(receber))
             Assert.Equal("LC", Campo(Of TextBox)(tela, "txtTIPO_BIOMETRIA").Text)
             Assert.Equal(3D, Campo(Of NumericUpDown)(tela, "txtIDENTIFICACAO").Value)
 
             ' A clock whose memory names no reader: Nitgen, with its defaults back.
             GravarMemoria("informacoes.txt")
-            Assert.True(CBool(Chamar(tela, "LerTipoBiometria")))
-            Chamar(tela, "CarregaDados")
+            ResponderCaixas(receber)
             Assert.Equal("Nitgen", Campo(Of TextBox)(tela, "txtTIPO_BIOMETRIA").Text)
             Assert.Equal(8D, Campo(Of NumericUpDown)(tela, "txtIDENTIFICACAO").Value)
 
-            Gerais.IP = "192.0.2.1"
-            Assert.False(CBool(Chamar(tela, "LerTipoBiometria")))
+            Campo(Of TextBox)(tela, "txtIP").Text = "192.0.2.1"
+            Assert.Empty(ResponderCaixas(receber))
             Assert.EndsWith("Erro ao ler tipo de biometria" & Environment.NewLine, Mensagens())
         End Using
     End Sub

@@ -84,6 +84,29 @@ Public Class EnvioTestes
         If modelo <> Gerais.TModelo.InnerRep Then Assert.Contains(Memoria("configuracoes.txt"), Function(l) l.StartsWith("ajuste_biometrico="))
     End Sub
 
+    <Theory>
+    <InlineData(Gerais.TModelo.InnerRepPlus)>
+    <InlineData(Gerais.TModelo.InnerRepPlusV5)>
+    <InlineData(Gerais.TModelo.InnerPonto4)>
+    Sub PrimeiroEnvioAUmRelogioVazioPedeConfirmacaoDoPadraoDoLeitor(modelo As Gerais.TModelo)
+        Dim pasta = NovoRelogio(modelo)
+        ArquivosDeEnvio(pasta, {"1", "MARIA", "12345678901", "0000"})
+        Dim pergunta = "O padrão do leitor de proximidade não poderá ser alterado após o primeiro envio. Tem certeza que deseja enviar o padrão Padrão Livre?"
+
+        Using tela As New frmENVIAR
+            Dim enviar = Sub() Chamar(tela, "lnkENVIAR_LinkClicked", Nothing, Nothing)
+            Assert.Equal({pergunta}, ResponderCaixas(enviar, DialogResult.No))
+            Assert.Empty(Memoria("empregador.txt"))
+
+            Assert.Equal({pergunta}, ResponderCaixas(enviar, DialogResult.Yes))
+            Assert.Contains("cnpj=12.345.678/0001-95", Memoria("empregador.txt"))
+
+            ' The clock now holds the employer: no question.
+            Assert.Empty(ResponderCaixas(enviar))
+        End Using
+        Assert.Equal(2, Text.RegularExpressions.Regex.Matches(Mensagens(), "Dados enviados com sucesso").Count)
+    End Sub
+
     <Fact>
     Sub CadaCodigoDeRecusaChegaAJanelaDeRejeitadosComSeuMotivo()
         Dim pasta = NovoRelogio(Gerais.TModelo.InnerRep)
