@@ -51,7 +51,7 @@ Namespace Sdk_Inner_Rep
             m_empregados.Clear()
         End Sub
 
-        ''' <summary>The keyboard flag is kept by the clock only as a way to punch: it is not stored.</summary>
+        ''' <summary>The keyboard flag is not stored.</summary>
         Public Function IncluiEmpregadoLista(nome As String, pis As String, cartao As String, nomeExibicao As String, usaTeclado As Boolean,
                                              senha As String, usaBiometria As Boolean) As Integer
             Return RelogioSimulado.IncluirEmpregado(m_empregados, nome, pis, cartao, nomeExibicao, senha, usaBiometria)

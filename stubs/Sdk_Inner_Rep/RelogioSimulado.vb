@@ -1,10 +1,11 @@
 ' Stand-in for the clock maker's SDK (namespace Sdk_Inner_Rep), a device: a simulated clock whose
 ' memory is a folder of plain text files (the folder in RELOGIO_SIMULADO, else relogio_simulado
 ' under the system's temp folder). It answers only at a loopback address.
-' Memory files: empregador.txt, configuracoes.txt and informacoes.txt (chave=valor lines),
-' empregados.txt (documento;nome;cartao;nome_exibicao;senha;biometria), afd.txt (the punch
-' records, one a line starting with its 9-digit NSR), tlm.txt (the TLM file sent) and
-' data_hora.txt (the date and time sent).
+' Memory files: empregador.txt, configuracoes.txt and informacoes.txt (chave=valor lines; a user
+' sets firmware= and leitor=LC or NITGEN in informacoes.txt), empregados.txt
+' (documento;nome;cartao;nome_exibicao;senha;biometria S or N), afd.txt (the punch records a user
+' writes, one a line starting with its 9-digit NSR), tlm.txt (the TLM file sent) and data_hora.txt
+' (the date and time sent).
 Imports System.Globalization
 Imports System.IO
 Imports System.Net
@@ -60,7 +61,7 @@ Namespace Sdk_Inner_Rep
             For Each par In valores
                 atuais(par.Key) = par.Value
             Next
-            Gravar(nome, atuais.Select(Function(p) p.Key & "=" & p.Value))
+            Gravar(nome, Linhas(atuais))
         End Sub
 
         Function Valor(valores As Dictionary(Of String, String), chave As String) As String
