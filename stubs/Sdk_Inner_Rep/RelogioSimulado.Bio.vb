@@ -61,7 +61,7 @@ Namespace Sdk_Inner_Rep
         Function Enviar(conectado As Boolean) As Integer
             Return Processar(conectado,
                 Sub(guardadas)
-                    Dim leitorLC As Boolean = RelogioSimulado.Ler("informacoes.txt").Any(Function(l) l.Replace(" ", "").ToUpper() = "LEITOR=LC")
+                    Dim leitorLC As Boolean = RelogioSimulado.Valor(RelogioSimulado.LerValores("informacoes.txt"), "leitor").ToUpper = "LC"
                     For Each item In m_itens
                         Dim chave As String = ChaveDoEmpregado(item.Chave)
                         If chave Is Nothing Then
