@@ -211,7 +211,7 @@ Public Class BiometriaTestes
             Clicar(tela, "btnENVIAR")
             Assert.Contains("ANA " & Ana.Pis, Linhas(Equipamento(tela)))
             ' The cancelled delete goes on by itself on the clock: let it end inside this test.
-            Threading.Thread.Sleep(3000 - CInt((Date.UtcNow - inicio).TotalMilliseconds))
+            Threading.Thread.Sleep(Math.Max(0, 3000 - CInt((Date.UtcNow - inicio).TotalMilliseconds)))
         End Using
     End Sub
 
