@@ -483,6 +483,9 @@ Public Class frmENVIAR
                             RetornoCMD = m_innerRepPlusV5.EnviarListaCompletaFuncionarios()
                         Case Gerais.TModelo.InnerPonto4
                             RetornoCMD = m_innerPonto4.EnviarListaCompletaEmpregados()
+                        Case Else
+                            ' The Inner Rep list goes with EnviaConfiguracoes below.
+                            RetornoCMD = 0
                     End Select
 
                     If (RetornoCMD <> 0) Then
@@ -678,8 +681,8 @@ Public Class frmENVIAR
 
 
                 ' Reached only after every step succeeded. Rejected employees are shown before the
-                ' final message.
-                If janela_rejeitados.TemRejeitados Then
+                ' final message, except in silent mode, where no window may wait on anyone.
+                If janela_rejeitados.TemRejeitados AndAlso Not Gerais.Silence Then
                     janela_rejeitados.ShowDialog()
                 End If
 
