@@ -68,6 +68,45 @@ Public Class FuncionarioDigitaisTelaTestes
         Return lista.Cast(Of Object).Select(Function(d) CType(d.GetType().GetProperty("Template").GetValue(d), Byte())).ToList()
     End Function
 
+    ''' <summary>
+    ''' A fresh simulated clock at loopback with an LC reader that holds Ana as an employee, under the
+    ''' model's document (PIS for Plus, CPF digits for v5 and Ponto 4); returns its memory folder.
+    ''' </summary>
+    Private Shared Function Relogio() As String
+        Dim pasta As String = Path.Combine(Path.GetTempPath(), "innerrep-testes", Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(pasta)
+        Environment.SetEnvironmentVariable("RELOGIO_SIMULADO", pasta)
+        Gerais.IP = "127.0.0.1"
+        Gerais.CpfResponsavel = "52998224725"
+        Dim documento As String = If(Gerais.Modelo = Gerais.TModelo.InnerRepPlus, PIS, Gerais.Somente_Numeros(CPF))
+        File.WriteAllText(Path.Combine(pasta, "empregados.txt"), documento & ";ANA SOUZA;101;ANA;;S" & vbLf)
+        File.WriteAllText(Path.Combine(pasta, "informacoes.txt"), "leitor=LC" & vbLf)
+        Return pasta
+    End Function
+
+    ''' <summary>The lines of the clock's templates file.</summary>
+    Private Shared Function NoRelogio(pasta As String) As String()
+        Dim arquivo As String = Path.Combine(pasta, "biometrias.txt")
+        Return If(File.Exists(arquivo), File.ReadAllLines(arquivo), {})
+    End Function
+
+    ''' <summary>
+    ''' "Comunicar", the choice, OK, and a wait (the screen's messages pumped) until the clock's thread
+    ''' has given the screen back.
+    ''' </summary>
+    Private Shared Sub Comunicar(tela As frmFUNCIONARIO_DIGITAIS, excluir As Boolean)
+        Clicar(tela, "btnCOMUNICAR")
+        Campo(Of RadioButton)(tela, If(excluir, "optCOM_EXCLUIR", "optCOM_ATUALIZAR")).Checked = True
+        Clicar(tela, "btnCOMU_OK")
+        Dim fio = Campo(Of Threading.Thread)(tela, "_threadComunicacao")
+        Dim limite = Date.Now.AddSeconds(30)
+        Do While fio IsNot Nothing AndAlso fio.IsAlive AndAlso Date.Now < limite
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+        Assert.False(Campo(Of Panel)(tela, "pnlENVIA_DIGITAIS").Visible)
+    End Sub
+
     <Fact>
     Sub AbreComONomeEOsDedosDoFuncionarioNoModelo()
         Dim id = Ana()
@@ -200,6 +239,8 @@ Public Class FuncionarioDigitaisTelaTestes
         Dim id = Ana()
         IncluirDigital(PIS, 1, "ana1")
         IncluirDigital(PIS, 2, "ana2")
+        Dim pasta = Relogio()
+        File.WriteAllText(Path.Combine(pasta, "biometrias.txt"), PIS & ";ana1;ana2" & vbLf)
 
         Using form = Tela(id)
             Clicar(form, "btnEXCLUIR")
@@ -214,10 +255,11 @@ Public Class FuncionarioDigitaisTelaTestes
             Chamar(form, "AtualizarGridViewDigitais")
             Clicar(form, "btnEXCLUIR")
             Campo(Of RadioButton)(form, "optEXC_TODAS").Checked = True
-            Dim caixas = ResponderCaixas(Sub() Clicar(form, "btnEXC_OK"), DialogResult.No)
+            Dim caixas = ResponderCaixas(Sub() Clicar(form, "btnEXC_OK"), DialogResult.Yes)
             Assert.Equal({"Deseja enviar a exclusão para o equipamento?"}, caixas)
             Assert.Equal("", Dedos(form))
             Assert.Empty(Digitais())
+            Assert.Empty(NoRelogio(pasta))
         End Using
     End Sub
 
@@ -225,8 +267,7 @@ Public Class FuncionarioDigitaisTelaTestes
     Sub CancelarInterrompeAComunicacaoEDevolveATela()
         Dim id = Ana()
         IncluirDigital(PIS, 1, "ana1")
-        Gerais.IP = "127.0.0.1"
-        Gerais.CpfResponsavel = "52998224725"
+        Relogio()
 
         Using form = Tela(id)
             Clicar(form, "btnCOMUNICAR")
@@ -242,6 +283,49 @@ Public Class FuncionarioDigitaisTelaTestes
             Assert.False(Campo(Of Panel)(form, "pnlENVIA_DIGITAIS").Visible)
             Assert.True(Campo(Of Button)(form, "btnCOMUNICAR").Enabled)
             Assert.Contains("Processo cancelado", Mensagens())
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData(Gerais.TModelo.InnerRepPlus, PIS)>
+    <InlineData(Gerais.TModelo.InnerRepPlusV5, "52998224725")>
+    <InlineData(Gerais.TModelo.InnerPonto4, "52998224725")>
+    Sub ComunicarEnviaOsDedosAoRelogioPelaChaveDoModeloEDepoisExclui(modelo As Gerais.TModelo, chave As String)
+        Dim id = Ana(modelo)
+        IncluirDigital(If(modelo = Gerais.TModelo.InnerRepPlus, PIS, CPF), 1, "ana1")
+        IncluirDigital(If(modelo = Gerais.TModelo.InnerRepPlus, PIS, CPF), 2, "ana2")
+        Dim pasta = Relogio()
+
+        Using form = Tela(id)
+            Comunicar(form, excluir:=False)
+            Assert.Equal({chave & ";ana1;ana2"}, NoRelogio(pasta))
+            Assert.Contains("Digitais atualizadas com êxito", Mensagens())
+
+            Comunicar(form, excluir:=True)
+            Assert.Empty(NoRelogio(pasta))
+            Assert.Contains("Digitais excluídas com êxito", Mensagens())
+        End Using
+    End Sub
+
+    <Fact>
+    Sub ComunicarSemDedosNaoEnviaEUmErroDoRelogioEAvisado()
+        Dim id = Ana()
+        Dim pasta = Relogio()
+        ' This clock reads Nitgen templates only.
+        File.WriteAllText(Path.Combine(pasta, "informacoes.txt"), "leitor=NITGEN" & vbLf)
+
+        Using form = Tela(id)
+            Clicar(form, "btnCOMUNICAR")
+            Clicar(form, "btnCOMU_OK")
+            Assert.Contains("Não há digitais cadastradas para este funcionário", Mensagens())
+            Assert.Null(Campo(Of Threading.Thread)(form, "_threadComunicacao"))
+
+            IncluirDigital(PIS, 1, "ana1")
+            Chamar(form, "AtualizarGridViewDigitais")
+            Comunicar(form, excluir:=False)
+            Assert.Contains("Houve um erro ao atualizar as digitais do equipamento", Mensagens())
+            Assert.Empty(NoRelogio(pasta))
+            Assert.True(Campo(Of Button)(form, "btnCOMUNICAR").Enabled)
         End Using
     End Sub
 
