@@ -14,28 +14,19 @@ Public Class BiometriaTestes
     Private Shared ReadOnly Bruno As New Pessoa With {.Nome = "BRUNO", .Pis = "23456789012", .Id = "1002", .Cpf = "123.456.789-09"}
     Private Shared ReadOnly Carla As New Pessoa With {.Nome = "CARLA", .Pis = "34567890123", .Id = "1003", .Cpf = "234.567.890-92"}
 
-    Private m_relogio As String
-
     ''' <summary>
     ''' A data folder with an empty database, set for the model and a fresh simulated clock at
     ''' loopback that holds these people as employees.
     ''' </summary>
     Private Sub NovoRelogio(modelo As Gerais.TModelo, ParamArray empregados() As Pessoa)
-        NovaPasta()
+        RelogioDeTeste.NovoRelogio(modelo)
         NovoBanco()
-        Gerais.Modelo = modelo
-        Gerais.IP = "127.0.0.1"
-        Gerais.CpfResponsavel = "52998224725"
-        m_relogio = Path.Combine(Path.GetTempPath(), "innerrep-testes", Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(m_relogio)
-        Environment.SetEnvironmentVariable("RELOGIO_SIMULADO", m_relogio)
-        File.WriteAllLines(Path.Combine(m_relogio, "empregados.txt"),
-                           empregados.Select(Function(p) ChaveRelogio(p) & ";" & p.Nome & ";" & p.Id & ";" & p.Nome & ";;S"))
+        GravarMemoria("empregados.txt", empregados.Select(Function(p) ChaveRelogio(p) & ";" & p.Nome & ";" & p.Id & ";" & p.Nome & ";;S").ToArray())
     End Sub
 
     ''' <summary>The clock also holds these templates (as a send would have left them).</summary>
     Private Sub DigitaisNoRelogio(ParamArray pessoas() As Pessoa)
-        File.WriteAllLines(Path.Combine(m_relogio, "biometrias.txt"), pessoas.Select(Function(p) ChaveRelogio(p) & ";" & p.Nome & "1;" & p.Nome & "2"))
+        GravarMemoria("biometrias.txt", pessoas.Select(Function(p) ChaveRelogio(p) & ";" & p.Nome & "1;" & p.Nome & "2").ToArray())
     End Sub
 
     ''' <summary>The key the clock holds: identifier, PIS, or CPF digits.</summary>
@@ -238,7 +229,7 @@ Public Class BiometriaTestes
     <Fact>
     Sub OEnvioUsaAsChamadasLCSoComLeitorLC()
         NovoRelogio(Gerais.TModelo.InnerRepPlusV5, Ana)
-        File.WriteAllLines(Path.Combine(m_relogio, "informacoes.txt"), {"leitor=LC"})
+        GravarMemoria("informacoes.txt", "leitor=LC")
         Dim topdata As New TopData
         Dim envio As New Dictionary(Of String, TopData.DadosDigitaisInnerRepPlus) From {
             {Gerais.Somente_Numeros(Ana.Cpf), New TopData.DadosDigitaisInnerRepPlus With {.Template1 = "A1", .Template2 = "A2"}}}

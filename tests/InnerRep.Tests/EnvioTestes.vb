@@ -7,15 +7,23 @@ Module RelogioDeTeste
     ''' <summary>A fresh data folder, a fresh memory for the simulated clock, and Gerais pointed at it.</summary>
     Function NovoRelogio(modelo As Gerais.TModelo) As String
         Dim pasta = NovaPasta()
-        Environment.SetEnvironmentVariable("RELOGIO_SIMULADO", Directory.CreateDirectory(pasta & "relogio").FullName)
+        LigarRelogio()
         Gerais.Modelo = modelo
-        Gerais.IP = "127.0.0.1"
-        Gerais.CpfResponsavel = "52998224725"
         Gerais.PadraoBarras = Gerais.TPadraoBarras.PadraoLivre
         Gerais.HabilitarEnvioUsb = False
         Gerais.EnvioTcp = True
         Return pasta
     End Function
+
+    ''' <summary>
+    ''' A fresh memory for the simulated clock, in the data folder, and Gerais pointed at it: 127.0.0.1
+    ''' with a valid responsible CPF.
+    ''' </summary>
+    Sub LigarRelogio()
+        Environment.SetEnvironmentVariable("RELOGIO_SIMULADO", Directory.CreateDirectory(Gerais.AppPath & "relogio").FullName)
+        Gerais.IP = "127.0.0.1"
+        Gerais.CpfResponsavel = "52998224725"
+    End Sub
 
     ''' <summary>The lines of one file in the clock's memory.</summary>
     Function Memoria(nome As String) As String()

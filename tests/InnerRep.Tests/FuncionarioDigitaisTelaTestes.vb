@@ -70,25 +70,13 @@ Public Class FuncionarioDigitaisTelaTestes
 
     ''' <summary>
     ''' A fresh simulated clock at loopback with an LC reader that holds Ana as an employee, under the
-    ''' model's document (PIS for Plus, CPF digits for v5 and Ponto 4); returns its memory folder.
+    ''' model's document (PIS for Plus, CPF digits for v5 and Ponto 4).
     ''' </summary>
-    Private Shared Function Relogio() As String
-        Dim pasta As String = Path.Combine(Path.GetTempPath(), "innerrep-testes", Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(pasta)
-        Environment.SetEnvironmentVariable("RELOGIO_SIMULADO", pasta)
-        Gerais.IP = "127.0.0.1"
-        Gerais.CpfResponsavel = "52998224725"
-        Dim documento As String = If(Gerais.Modelo = Gerais.TModelo.InnerRepPlus, PIS, Gerais.Somente_Numeros(CPF))
-        File.WriteAllText(Path.Combine(pasta, "empregados.txt"), documento & ";ANA SOUZA;101;ANA;;S" & vbLf)
-        File.WriteAllText(Path.Combine(pasta, "informacoes.txt"), "leitor=LC" & vbLf)
-        Return pasta
-    End Function
-
-    ''' <summary>The lines of the clock's templates file.</summary>
-    Private Shared Function NoRelogio(pasta As String) As String()
-        Dim arquivo As String = Path.Combine(pasta, "biometrias.txt")
-        Return If(File.Exists(arquivo), File.ReadAllLines(arquivo), {})
-    End Function
+    Private Shared Sub Relogio()
+        LigarRelogio()
+        GravarMemoria("empregados.txt", If(Gerais.Modelo = Gerais.TModelo.InnerRepPlus, PIS, Gerais.Somente_Numeros(CPF)) & ";ANA SOUZA;101;ANA;;S")
+        GravarMemoria("informacoes.txt", "leitor=LC")
+    End Sub
 
     ''' <summary>
     ''' "Comunicar", the choice, OK, and a wait (the screen's messages pumped) until the clock's thread
@@ -239,8 +227,8 @@ Public Class FuncionarioDigitaisTelaTestes
         Dim id = Ana()
         IncluirDigital(PIS, 1, "ana1")
         IncluirDigital(PIS, 2, "ana2")
-        Dim pasta = Relogio()
-        File.WriteAllText(Path.Combine(pasta, "biometrias.txt"), PIS & ";ana1;ana2" & vbLf)
+        Relogio()
+        GravarMemoria("biometrias.txt", PIS & ";ana1;ana2")
 
         Using form = Tela(id)
             Clicar(form, "btnEXCLUIR")
@@ -259,7 +247,7 @@ Public Class FuncionarioDigitaisTelaTestes
             Assert.Equal({"Deseja enviar a exclusão para o equipamento?"}, caixas)
             Assert.Equal("", Dedos(form))
             Assert.Empty(Digitais())
-            Assert.Empty(NoRelogio(pasta))
+            Assert.Empty(Memoria("biometrias.txt"))
         End Using
     End Sub
 
@@ -294,15 +282,15 @@ Public Class FuncionarioDigitaisTelaTestes
         Dim id = Ana(modelo)
         IncluirDigital(If(modelo = Gerais.TModelo.InnerRepPlus, PIS, CPF), 1, "ana1")
         IncluirDigital(If(modelo = Gerais.TModelo.InnerRepPlus, PIS, CPF), 2, "ana2")
-        Dim pasta = Relogio()
+        Relogio()
 
         Using form = Tela(id)
             Comunicar(form, excluir:=False)
-            Assert.Equal({chave & ";ana1;ana2"}, NoRelogio(pasta))
+            Assert.Equal({chave & ";ana1;ana2"}, Memoria("biometrias.txt"))
             Assert.Contains("Digitais atualizadas com êxito", Mensagens())
 
             Comunicar(form, excluir:=True)
-            Assert.Empty(NoRelogio(pasta))
+            Assert.Empty(Memoria("biometrias.txt"))
             Assert.Contains("Digitais excluídas com êxito", Mensagens())
         End Using
     End Sub
@@ -310,9 +298,9 @@ Public Class FuncionarioDigitaisTelaTestes
     <Fact>
     Sub ComunicarSemDedosNaoEnviaEUmErroDoRelogioEAvisado()
         Dim id = Ana()
-        Dim pasta = Relogio()
+        Relogio()
         ' This clock reads Nitgen templates only.
-        File.WriteAllText(Path.Combine(pasta, "informacoes.txt"), "leitor=NITGEN" & vbLf)
+        GravarMemoria("informacoes.txt", "leitor=NITGEN")
 
         Using form = Tela(id)
             Clicar(form, "btnCOMUNICAR")
@@ -324,7 +312,7 @@ Public Class FuncionarioDigitaisTelaTestes
             Chamar(form, "AtualizarGridViewDigitais")
             Comunicar(form, excluir:=False)
             Assert.Contains("Houve um erro ao atualizar as digitais do equipamento", Mensagens())
-            Assert.Empty(NoRelogio(pasta))
+            Assert.Empty(Memoria("biometrias.txt"))
             Assert.True(Campo(Of Button)(form, "btnCOMUNICAR").Enabled)
         End Using
     End Sub
