@@ -186,8 +186,6 @@ Public Class frmCONFIG
             txtSENHA_BIO.Text = Gerais.SenhaBio
         End If
 
-        nudDIGITOS.Value = Gerais.DigitosCracha
-
         chkHABILITAR_TECLADO.Checked = Gerais.HabilitarTeclado
 
         txtULTIMO_NSR.Text = Gerais.UltimoNSRLido.ToString
@@ -222,6 +220,9 @@ Public Class frmCONFIG
         Else
             cboPADRAO_CRACHA.SelectedIndex = Gerais.PadraoBarras
         End If
+
+        ' After the format, whose change sets its own digit count.
+        nudDIGITOS.Value = Gerais.DigitosCracha
 
         If Not String.IsNullOrEmpty(Gerais.CpfResponsavel) Then
             mskCPF.Text = Gerais.CpfResponsavel

@@ -358,9 +358,9 @@ Public Class frmMANUTENCAO_DIGITAL
                 tabela.Columns.Add("n_identificador", GetType(String))
                 tabela.Columns.Add("template", GetType(String))
 
-                ' Adds one table row per selected grid row, holding only the identifier and
-                ' template columns.
-                For Each linha As DataGridViewRow In dgvDIGITAIS_SISTEMA.SelectedRows
+                ' Adds one table row per selected grid row, in the grid's order (finger 1 before
+                ' finger 2), holding only the identifier and template columns.
+                For Each linha As DataGridViewRow In dgvDIGITAIS_SISTEMA.SelectedRows.Cast(Of DataGridViewRow).OrderBy(Function(l) l.Index)
                     tabela.Rows.Add(linha.Cells("n_identificador").Value, linha.Cells("template").Value)
                 Next
 

@@ -32,10 +32,8 @@ Public Class frmRECEBER
             sw.Write(afd.ToString)
         End Using
 
-        ' Each loop raises UltimoNSRLido before requesting, so it always ends on the last NSR
-        ' requested, even one that failed or was cancelled. Stepping back one makes the next run
-        ' ask for that number again, e.g. saved 10, NSR 11 fails, 10 is saved.
-        Gerais.UltimoNSRLido -= 1
+        ' Each loop raises UltimoNSRLido only for a record it has read, so it ends on the last NSR
+        ' collected, or on the value it started with.
         Gerais.SalvaDados()
 
     End Sub
@@ -80,11 +78,7 @@ Public Class frmRECEBER
                 Return
             End If
 
-            ' Raised before the request, so the counter always holds the NSR currently being asked
-            ' for.
-            Gerais.UltimoNSRLido += 1
-
-            If RepComunic.SolicitarRegistroNsr(Gerais.UltimoNSRLido) <> 0 Then
+            If RepComunic.SolicitarRegistroNsr(Gerais.UltimoNSRLido + 1) <> 0 Then
                 Gerais.Mensagem("Falha ao coletar dados do REP", MsgBoxStyle.Exclamation)
                 Return
             End If
@@ -126,6 +120,7 @@ Public Class frmRECEBER
             ' repeats while the status is 1.
             If status = 3 Or status = 2 Then
                 strRegistro = RepComunic.LerRegistroLinha()
+                Gerais.UltimoNSRLido += 1
 
                 ' Only lines with "3" at index 9 (the tenth character) are kept. The line must be
                 ' at least 10 characters long or Substring throws.
@@ -169,9 +164,7 @@ Public Class frmRECEBER
                 Return
             End If
 
-            Gerais.UltimoNSRLido += 1
-
-            If RepComunic.SolicitarRegistroNsr(Gerais.UltimoNSRLido) <> 0 Then
+            If RepComunic.SolicitarRegistroNsr(Gerais.UltimoNSRLido + 1) <> 0 Then
                 Gerais.Mensagem("Falha ao coletar dados do REP", MsgBoxStyle.Exclamation)
                 Return
             End If
@@ -209,6 +202,7 @@ Public Class frmRECEBER
 
             If status = 3 Or status = 2 Then
                 strRegistro = RepComunic.LerRegistroLinha()
+                Gerais.UltimoNSRLido += 1
 
                 If strRegistro.Substring(9, 1) = "3" Then
                     afd.AppendLine(strRegistro)
@@ -262,13 +256,11 @@ Public Class frmRECEBER
                 Return
             End If
 
-            Gerais.UltimoNSRLido += 1
-
             Dim cont As Integer = 0
             Dim strRegistro As String
             Dim status As Integer = 0
 
-            If RepComunic.SolicitaRegistroDoNsr(Gerais.UltimoNSRLido) <> 0 Then
+            If RepComunic.SolicitaRegistroDoNsr(Gerais.UltimoNSRLido + 1) <> 0 Then
                 Gerais.Mensagem("Falha ao coletar dados do REP", MsgBoxStyle.Exclamation)
                 Return
             End If
@@ -301,6 +293,7 @@ Public Class frmRECEBER
 
             If status = 3 Or status = 2 Then
                 strRegistro = RepComunic.LeLinhaDoRegistro()
+                Gerais.UltimoNSRLido += 1
 
                 If strRegistro.Substring(9, 1) = "3" Then
                     afd.AppendLine(strRegistro)

@@ -119,6 +119,8 @@ Public Class BiometriaTestes
             caixas = ResponderCaixas(Sub() Clicar(tela, "btnENVIAR"))
             Assert.Equal({"ANA " & ChaveBanco(Ana)}, Linhas(Equipamento(tela)))
         End Using
+        ' Finger 1 in the first slot, however the grid hands the selected rows.
+        Assert.Equal({ChaveRelogio(Ana) & ";A1;A2"}, Memoria("biometrias.txt"))
         Dim aviso As String = Assert.Single(caixas)
         Assert.Contains(Gerais.Somente_Numeros(ChaveBanco(Bruno)), aviso)
         Assert.Contains("é necessário enviar os funcionários", aviso)

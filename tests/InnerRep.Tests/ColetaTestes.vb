@@ -24,7 +24,20 @@ Public Class ColetaTestes
         Using tela As New frmRECEBER
             Chamar(tela, "ColetarRegistros")
             Assert.Equal({afd(4)}, File.ReadAllLines(pasta & "registros.txt"))
+        End Using
 
+        ' A run refused before any request (no CPF on Plus and v5) or cancelled (Inner Rep) keeps the NSR.
+        Dim cpf = Gerais.CpfResponsavel
+        Gerais.CpfResponsavel = ""
+        Using tela As New frmRECEBER
+            Chamar(tela, "btnFECHAR_Click", Nothing, EventArgs.Empty)
+            Chamar(tela, "ColetarRegistros")
+        End Using
+        Assert.NotEqual("", Mensagens())
+        File.Delete(pasta & "log.txt")
+        Gerais.CpfResponsavel = cpf
+
+        Using tela As New frmRECEBER
             ' Nothing new: nothing added.
             Chamar(tela, "ColetarRegistros")
             Assert.Equal({afd(4)}, File.ReadAllLines(pasta & "registros.txt"))

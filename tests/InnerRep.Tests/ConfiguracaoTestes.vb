@@ -15,6 +15,7 @@ Public Class ConfiguracaoTestes
             Campo(Of TextBox)(tela, "txtIP").Text = "127.0.0.1"
             Campo(Of CheckBox)(tela, "chkPADRAO_PORTA").Checked = False
             Campo(Of TextBox)(tela, "txtPORTA").Text = "3570"
+            Campo(Of NumericUpDown)(tela, "nudDIGITOS").Value = 12
             Campo(Of MaskedTextBox)(tela, "mskCPF").Text = "52998224725"
             Campo(Of CheckBox)(tela, "chkPADRAO_SENHA_COMU").Checked = False
             Campo(Of TextBox)(tela, "txtSENHA_COMU").Text = "4321"
@@ -44,6 +45,7 @@ Public Class ConfiguracaoTestes
         Assert.Equal(New Date(2026, 11, 1), Gerais.VeraoDataIni)
         Assert.Equal("23:59", Gerais.VeraoHoraFim)
         Assert.Equal(New Date(2027, 2, 20), Gerais.VeraoDataFim)
+        Assert.Equal(12, Gerais.DigitosCracha)
 
         Using tela As New frmCONFIG
             tela.Show()
@@ -51,7 +53,12 @@ Public Class ConfiguracaoTestes
             Assert.Equal(CByte(Gerais.TModelo.InnerRepPlus), Campo(Of ComboBox)(tela, "cboModelo").SelectedValue)
             Assert.Equal("4321", Campo(Of TextBox)(tela, "txtSENHA_COMU").Text)
             Assert.Equal("20/02/2027", Campo(Of MaskedTextBox)(tela, "mskVERAO_DATA_FIM").Text)
+            Assert.Equal(12D, Campo(Of NumericUpDown)(tela, "nudDIGITOS").Value)
+
+            ' Concluir with no change writes the same .ini.
+            Assert.True(CBool(Chamar(tela, "SalvaDados")))
         End Using
+        Assert.Equal(ini, File.ReadAllText(pasta & "rep00001.ini"))
     End Sub
 
     <Fact>
