@@ -34,16 +34,11 @@ Namespace Sdk_Inner_Rep
         End Function
 
         Public Function EnviarArquivoTLM() As Integer
-            If Not Conectado OrElse m_tlm Is Nothing Then Return 1
-            RelogioSimulado.Gravar("tlm.txt", m_tlm)
-            Return 0
+            Return RelogioSimulado.EnviarTLM(Conectado, m_tlm)
         End Function
 
         Public Function ConfiguraEmpregador(razaoSocial As String, cnpj As String, cei As String, tipoIdentificador As Integer) As Integer
-            m_empregador("tipo_identificador") = tipoIdentificador.ToString
-            m_empregador("cnpj") = cnpj
-            m_empregador("cei") = cei
-            m_empregador("razao_social") = razaoSocial
+            RelogioSimulado.DefinirEmpregador(m_empregador, razaoSocial, cnpj, cei, tipoIdentificador)
             Return 0
         End Function
 
@@ -68,8 +63,7 @@ Namespace Sdk_Inner_Rep
 
         Public Function ConfiguraHorarioVerao(diaIni As Integer, mesIni As Integer, anoIni As Integer, horaIni As Integer, minutoIni As Integer,
                                               diaFim As Integer, mesFim As Integer, anoFim As Integer, horaFim As Integer, minutoFim As Integer) As Integer
-            m_configuracoes("horario_verao") = String.Format("{0:00}/{1:00}/{2:00} {3:00}:{4:00} a {5:00}/{6:00}/{7:00} {8:00}:{9:00}",
-                                                             diaIni, mesIni, anoIni, horaIni, minutoIni, diaFim, mesFim, anoFim, horaFim, minutoFim)
+            m_configuracoes("horario_verao") = RelogioSimulado.HorarioVerao(diaIni, mesIni, anoIni, horaIni, minutoIni, diaFim, mesFim, anoFim, horaFim, minutoFim)
             Return 0
         End Function
 
@@ -91,8 +85,7 @@ Namespace Sdk_Inner_Rep
         ''' <summary>Looks up record nsr; refused (1) out of reach. Status 2 with the record, 4 when there is none.</summary>
         Public Function SolicitaRegistroDoNsr(nsr As Integer) As Integer
             If Not Conectado Then Return 1
-            m_registro = RelogioSimulado.RegistroAfd(nsr)
-            m_status = If(m_registro Is Nothing, 4, 2)
+            m_status = RelogioSimulado.RegistroAfd(nsr, m_registro)
             Return 0
         End Function
 

@@ -22,16 +22,10 @@ Namespace Sdk_Inner_Rep
             Return caminho
         End Function
 
-        ''' <summary>True when the address is a loopback address, or a name that resolves to one.</summary>
+        ''' <summary>True when the address is a loopback address.</summary>
         Function Alcancavel(endereco As String) As Boolean
-            If String.IsNullOrEmpty(endereco) Then Return False
             Dim ip As IPAddress = Nothing
-            If IPAddress.TryParse(endereco, ip) Then Return IPAddress.IsLoopback(ip)
-            Try
-                Return Dns.GetHostAddresses(endereco).Any(Function(a) IPAddress.IsLoopback(a))
-            Catch ex As Exception
-                Return False
-            End Try
+            Return IPAddress.TryParse(endereco, ip) AndAlso IPAddress.IsLoopback(ip)
         End Function
 
         ''' <summary>The lines of one memory file; none when it does not exist.</summary>
@@ -109,6 +103,19 @@ Namespace Sdk_Inner_Rep
             Return empregador.ToDictionary(Function(p) p.Key, Function(p) p.Value.ToUpper)
         End Function
 
+        ''' <summary>Holds the employer's identification until it is sent.</summary>
+        Sub DefinirEmpregador(empregador As Dictionary(Of String, String), razaoSocial As String, cnpj As String, cei As String, tipoIdentificador As Integer)
+            empregador("tipo_identificador") = tipoIdentificador.ToString
+            empregador("cnpj") = cnpj
+            empregador("cei") = cei
+            empregador("razao_social") = razaoSocial
+        End Sub
+
+        ''' <summary>The daylight-saving period from its start and end day, month, year, hour and minute.</summary>
+        Function HorarioVerao(ParamArray partes() As Integer) As String
+            Return String.Format("{0:00}/{1:00}/{2:00} {3:00}:{4:00} a {5:00}/{6:00}/{7:00} {8:00}:{9:00}", partes.Cast(Of Object).ToArray())
+        End Function
+
         ''' <summary>Reads a TLM file to hold: 2 no path, 1 no such file, 3 unreadable, 0 read.</summary>
         Function LerArquivoTLM(caminho As String, ByRef linhas As String()) As Integer
             If String.IsNullOrEmpty(caminho) Then Return 2
@@ -121,15 +128,23 @@ Namespace Sdk_Inner_Rep
             Return 0
         End Function
 
+        ''' <summary>Stores the TLM file held: 1 out of reach or none held, 0 stored.</summary>
+        Function EnviarTLM(conectado As Boolean, tlm As String()) As Integer
+            If Not conectado OrElse tlm Is Nothing Then Return 1
+            Gravar("tlm.txt", tlm)
+            Return 0
+        End Function
+
         ''' <summary>Stores this computer's date and time as the clock's.</summary>
         Sub GravarDataHora()
             Gravar("data_hora.txt", {Date.Now.ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.InvariantCulture)})
         End Sub
 
-        ''' <summary>The AFD record with this NSR, or Nothing.</summary>
-        Function RegistroAfd(nsr As Integer) As String
+        ''' <summary>The AFD record with this NSR, or Nothing, and the read's status: 2 with the record, 4 when there is none.</summary>
+        Function RegistroAfd(nsr As Integer, ByRef registro As String) As Integer
             Dim numero As Integer
-            Return Ler("afd.txt").FirstOrDefault(Function(l) l.Length >= 9 AndAlso Integer.TryParse(l.Substring(0, 9), numero) AndAlso numero = nsr)
+            registro = Ler("afd.txt").FirstOrDefault(Function(l) l.Length >= 9 AndAlso Integer.TryParse(l.Substring(0, 9), numero) AndAlso numero = nsr)
+            Return If(registro Is Nothing, 4, 2)
         End Function
 
         ''' <summary>A USB file in the chosen folder; 1 when the folder is not given or does not exist.</summary>

@@ -87,8 +87,7 @@ Namespace Secullum.DBA
                 Next
                 sql = "INSERT INTO " & m_tabela & " (" & String.Join(", ", m_campos) & ") VALUES (" & String.Join(", ", nomes) & ")"
             Else
-                sql = "DELETE FROM " & m_tabela
-                If m_condicoes.Count > 0 Then sql &= " WHERE " & String.Join(" AND ", m_condicoes)
+                sql = "DELETE FROM " & m_tabela & " WHERE " & String.Join(" AND ", m_condicoes)
             End If
 
             Using conexao = Abrir(), comando As New SqliteCommand(sql, conexao)

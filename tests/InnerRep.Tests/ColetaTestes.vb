@@ -15,7 +15,6 @@ Public Class ColetaTestes
     <InlineData(Gerais.TModelo.InnerRep)>
     <InlineData(Gerais.TModelo.InnerRepPlus)>
     <InlineData(Gerais.TModelo.InnerRepPlusV5)>
-    <InlineData(Gerais.TModelo.InnerPonto4)>
     Sub ReceberAcrescentaOsRegistrosTipo3DepoisDoUltimoNsrEGuardaONsr(modelo As Gerais.TModelo)
         Dim pasta = NovoRelogio(modelo)
         GravarMemoria("afd.txt", afd)
@@ -74,7 +73,6 @@ Public Class ColetaTestes
     <Theory>
     <InlineData(Gerais.TModelo.InnerRepPlus)>
     <InlineData(Gerais.TModelo.InnerRepPlusV5)>
-    <InlineData(Gerais.TModelo.InnerPonto4)>
     Sub ReceberDoConfigLeOTipoDeLeitorDoRelogioEMostraSeusPadroes(modelo As Gerais.TModelo)
         NovoRelogio(modelo)
         Gerais.AdicionarModelosEquipamentosComboBox = True

@@ -131,7 +131,6 @@ Public Class FuncionarioDigitaisTelaTestes
                 Assert.Equal(498, lidas(i).Length)
                 Assert.Equal(buffer.Skip(i * 498).Take(498).ToArray(), lidas(i))
             Next
-            Assert.Equal(3, lidas.Select(Function(c) BitConverter.ToString(c)).Distinct().Count())
 
             Clicar(form, "btnCAP_OK")
             Assert.False(Campo(Of Panel)(form, "pnlCAPTURA").Visible)

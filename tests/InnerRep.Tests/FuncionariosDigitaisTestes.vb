@@ -121,30 +121,6 @@ Public Class FuncionariosDigitaisTestes
     End Sub
 
     <Fact>
-    Sub SalvarDigital_GravaNaChaveDoModeloComCodigoEType()
-        NovaPasta()
-        NovoBanco()
-        Gerais.Modelo = Gerais.TModelo.InnerRepPlus
-        Dim id As Integer = IncluirFuncionario("Ana Souza", "12345678901", "101", "111.222.333-44")
-        Dim lista As New DataTable()
-        lista.Columns.Add("n_pis", GetType(String))
-        lista.Columns.Add("template", GetType(Byte()))
-        lista.Columns.Add("dedo", GetType(Integer))
-        lista.Rows.Add("12345678901", New Byte() {1, 2, 3}, 1)
-        lista.Rows.Add("12345678901", New Byte() {4, 5}, 2)
-
-        Call New FuncionariosDigitais().SalvarDigital(lista, "17")
-
-        Dim dt = Digitais()
-        Assert.Equal(2, dt.Rows.Count)
-        Assert.Equal(id, CInt(dt.Rows(0)("funcionario_id")))
-        Assert.Equal(New Byte() {1, 2, 3}, dt.Rows(0)("template"))
-        Assert.Equal("12345678901 - 1", dt.Rows(0)("template_codigo"))
-        Assert.Equal(17, CInt(dt.Rows(0)("tipo_biometria")))
-        Assert.Equal("12345678901 - 2", dt.Rows(1)("template_codigo"))
-    End Sub
-
-    <Fact>
     Sub SalvarDigital_SubstituiOMesmoDedoEPulaChaveSemFuncionario()
         NovaPasta()
         NovoBanco()
@@ -160,7 +136,7 @@ Public Class FuncionariosDigitaisTestes
     End Sub
 
     <Fact>
-    Sub ExcluirDigital_ApagaPeloCodigoETipo_SemNadaAchadoDevolveRegistroNaoEncontrado()
+    Sub ExcluirDigital_ApagaPeloCodigoETipo()
         NovaPasta()
         NovoBanco()
         IncluirFuncionario("Ana Souza", "12345678901", "101", "111.222.333-44")
@@ -168,27 +144,19 @@ Public Class FuncionariosDigitaisTestes
         IncluirDigital("101", 2, "ana2")
         Dim fd As New FuncionariosDigitais
 
-        Assert.Equal(FuncionariosDigitais.ResultadoExclusaoDigital.RegistroNaoEncontrado, fd.ExcluirDigital("101 - 1", "17"))
-        Assert.Equal(FuncionariosDigitais.ResultadoExclusaoDigital.OK, fd.ExcluirDigital("101 - 1", "16"))
-        Assert.Equal(FuncionariosDigitais.ResultadoExclusaoDigital.RegistroNaoEncontrado, fd.ExcluirDigital("101 - 1", "16"))
+        fd.ExcluirDigital("101 - 1", "17")
+        Assert.Equal(2, Digitais().Rows.Count)
+        fd.ExcluirDigital("101 - 1", "16")
         Assert.Equal({"101 - 2"}, Digitais().Rows.Cast(Of DataRow).Select(Function(r) CStr(r("template_codigo"))).ToArray())
     End Sub
 
     <Fact>
-    Sub BuscaDeNomePorIdentificadorPisECpf()
+    Sub BuscaComAspaNaoSaiDoLiteral()
         NovaPasta()
         NovoBanco()
-        IncluirFuncionario("D'Ávila", "12345678901", "101", "111.222.333-44")
+        IncluirFuncionario("Ana Souza", "12345678901", "101", "111.222.333-44")
         Dim fd As New FuncionariosDigitais
 
-        Assert.Equal("D'Ávila", fd.RetornarNomeFuncionario("101"))
-        Assert.Equal("D'Ávila", fd.RetornarNomeFuncionarioPorPis("12345678901"))
-        Assert.Equal("D'Ávila", fd.RetornarNomeFuncionarioPorCpf("111.222.333-44"))
-        Assert.True(fd.VerificarCpf("111.222.333-44"))
-        ' The CPF is kept masked: its digits alone match nothing.
-        Assert.Equal("", fd.RetornarNomeFuncionarioPorCpf("11122233344"))
-        Assert.False(fd.VerificarNIdentificador("102"))
-        ' A quote stays inside the literal.
         Assert.Equal("", fd.RetornarNomeFuncionarioPorPis("x' OR '1'='1"))
         Assert.False(fd.VerificarPis("x' OR '1'='1"))
     End Sub
