@@ -385,6 +385,8 @@ Public Class frmENVIAR
                     cartao = L("cartao").ToString
                     If UsaNumeroCPF Then
                         cpf = L("cpf").ToString
+                        ' On these models the rejected window lists the CPF as the document.
+                        pis = cpf
                     Else
                         pis = L("pis").ToString
                     End If
@@ -681,9 +683,10 @@ Public Class frmENVIAR
 
 
                 ' Reached only after every step succeeded. Rejected employees are shown before the
-                ' final message, except in silent mode, where no window may wait on anyone.
+                ' final message, except in silent mode, where no window may wait on anyone. The
+                ' window belongs to the screen's thread, so it is shown there.
                 If janela_rejeitados.TemRejeitados AndAlso Not Gerais.Silence Then
-                    janela_rejeitados.ShowDialog()
+                    Me.Invoke(New MethodInvoker(Sub() janela_rejeitados.ShowDialog()))
                 End If
 
                 If digitarNovamentePis Then
@@ -702,17 +705,16 @@ Public Class frmENVIAR
 
     ''' <summary>
     ''' Retries up to 10 times, 100 ms apart, which adds about 1 s of sleeping in the worst case.
-    ''' The loop ends on the first zero from either call. When the general settings go through,
-    ''' EnviarAjusteBiometrico is not called in that pass. The code returned is the last one seen.
+    ''' Each pass sends the general settings and, once they go through, the biometric adjustment;
+    ''' the loop ends when both return zero. The code returned is the last one seen.
     ''' </summary>
     Private Function EnviarConfiguracoesInnerRepPlus() As Integer
         Dim RetornoCMD As Integer
         For i As Integer = 1 To 10
             RetornoCMD = m_repRepPlus.EnviarConfiguracoesGerais()
             If RetornoCMD = 0 Then
-                Exit For
+                RetornoCMD = m_repRepPlus.EnviarAjusteBiometrico()
             End If
-            RetornoCMD = m_repRepPlus.EnviarAjusteBiometrico()
             If RetornoCMD = 0 Then
                 Exit For
             End If
@@ -772,17 +774,15 @@ Public Class frmENVIAR
 
     ''' <summary>
     ''' Same retry pattern as EnviarConfiguracoesInnerRepPlus. It makes up to 10 passes, 100 ms
-    ''' apart, and ends on the first zero from either the general settings call or the biometric
-    ''' adjustment call.
+    ''' apart, and ends when the general settings and then the biometric adjustment return zero.
     ''' </summary>
     Private Function EnviarConfiguracoesInnerPonto4() As Integer
         Dim RetornoCMD As Integer
         For i As Integer = 1 To 10
             RetornoCMD = m_innerPonto4.EnviarConfiguracoesGerais()
             If RetornoCMD = 0 Then
-                Exit For
+                RetornoCMD = m_innerPonto4.EnviarAjusteBiometrico()
             End If
-            RetornoCMD = m_innerPonto4.EnviarAjusteBiometrico()
             If RetornoCMD = 0 Then
                 Exit For
             End If
@@ -1306,8 +1306,9 @@ Public Class frmENVIAR
             RealizarEnvio()
         Else
             ' The folder is asked for before the send. Cancelling leaves the path as String.Empty,
-            ' and the send still starts.
+            ' and then nothing is sent.
             m_caminhoDadosUsb = SolicitarCaminhoArquivoDados()
+            If m_caminhoDadosUsb = String.Empty Then Exit Sub
             SalvarUltimoEnvio(False)
             RealizarEnvio()
         End If

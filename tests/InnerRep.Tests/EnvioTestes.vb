@@ -134,6 +134,28 @@ Public Class EnvioTestes
     End Sub
 
     <Fact>
+    Sub JanelaDeRejeitadosAbreNaLinhaDaTelaDeEnvio()
+        Dim pasta = NovoRelogio(Gerais.TModelo.InnerRep)
+        ArquivosDeEnvio(pasta, {"1", "MARIA", "12345678901", "0000"}, {"2", "RECUSADO", "123", "0000"})
+        Gerais.Silence = False
+        Dim linha As Threading.Thread = Nothing
+
+        Using tela As New frmENVIAR
+            Dim janela = Campo(Of frmREJEITADAS)(tela, "janela_rejeitados")
+            AddHandler janela.Shown, Sub()
+                                         linha = Threading.Thread.CurrentThread
+                                         janela.Close()
+                                     End Sub
+            tela.Show()
+            Campo(Of RadioButton)(tela, "optTCP_IP").Checked = True
+            ' The send runs on a worker thread, as the screen's OK starts it.
+            Assert.Equal({"Dados enviados com sucesso"}, ResponderCaixas(Sub() Chamar(tela, "btnTIPO_ENVIO_OK_Click", Nothing, EventArgs.Empty)))
+        End Using
+        Gerais.Silence = True
+        Assert.Same(Threading.Thread.CurrentThread, linha)
+    End Sub
+
+    <Fact>
     Sub CpfComDigitoErradoOuRelogioForaDeAlcanceParamOEnvio()
         Dim casos = {(Gerais.TModelo.InnerRepPlus, "127.0.0.1", "52998224724", "CPF Utilizado para Comunicação Inválido"),
                      (Gerais.TModelo.InnerRep, "192.0.2.1", "", "Ocorreu uma falha na comunicação com o REP"),
