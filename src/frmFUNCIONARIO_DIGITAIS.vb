@@ -39,6 +39,7 @@ Public Class frmFUNCIONARIO_DIGITAIS
     Private _listaDigitaisCapturadas As New List(Of Digital)
     Private _funcionarioPis As String
     Private _funcionarioCpf As String
+    Private _funcionarioIdentificador As String
     Private _dedoNumero As Short
 
     ''' <summary>
@@ -83,11 +84,10 @@ Public Class frmFUNCIONARIO_DIGITAIS
             File.Delete(Application.StartupPath & "\SPL_ASO12_ID_Infos.dat")
         End If
 
-        ' Removes leftover tmpXXXX.tmp files such as those Path.GetTempFileName creates in
-        ' RecuperarUltimaImagemCapturada. Image.FromFile keeps its file open while the image
-        ' lives.
-        Directory.GetFiles(Path.GetTempPath, "*.tmp").
-            Where(Function(caminho) Regex.IsMatch(caminho, "tmp([a-zA-Z0-9]+).tmp")).
+        ' Removes leftover InnerRepXXXX.tmp files, the names RecuperarUltimaImagemCapturada gives
+        ' its capture images; other programs' files in the temp folder are left alone.
+        Directory.GetFiles(Path.GetTempPath, "InnerRep*.tmp").
+            Where(Function(caminho) Regex.IsMatch(Path.GetFileName(caminho), "^InnerRep([a-zA-Z0-9]+)\.tmp$")).
             ToList.ForEach(Sub(arquivo) File.Delete(arquivo))
 
         ' FuncionarioId must be set before the form loads. A missing row throws inside
@@ -150,7 +150,7 @@ Public Class frmFUNCIONARIO_DIGITAIS
 
     Private Sub dgvGRADE_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvGRADE.CellDoubleClick
         If dgvGRADE.CurrentRow IsNot Nothing Then
-            AbrirTelaCaptura(BuscarDedoSelecionado)
+            btnALTERAR_Click(sender, e)
         End If
     End Sub
 
@@ -288,12 +288,13 @@ Public Class frmFUNCIONARIO_DIGITAIS
         Dim BANCO As New BancoDeDados
 
         Try
-            Using DADOS = BANCO.RetornaTabela("SELECT nome, n_pis, cpf FROM funcionarios WHERE id = " & FuncionarioId)
+            Using DADOS = BANCO.RetornaTabela("SELECT nome, n_pis, cpf, n_identificador FROM funcionarios WHERE id = " & FuncionarioId)
                 ' A null name is treated the same as an employee not found.
                 If Not IsDBNull(DADOS.Rows(0).Item(0)) Then
                     lblNOME.Text = DADOS.Rows(0).Item(0).ToString
                     _funcionarioPis = DADOS.Rows(0).Item(1).ToString
                     _funcionarioCpf = DADOS.Rows(0).Item(2).ToString
+                    _funcionarioIdentificador = DADOS.Rows(0).Item(3).ToString
                     Return True
                 Else
                     Return False
@@ -647,7 +648,7 @@ Public Class frmFUNCIONARIO_DIGITAIS
     End Sub
 
     Private Sub RecuperarUltimaImagemCapturada()
-        Dim caminhoImagem As String = Path.GetTempFileName()
+        Dim caminhoImagem As String = Path.Combine(Path.GetTempPath, "InnerRep" & Guid.NewGuid.ToString("N") & ".tmp")
 
         Dim Result = ASO15.SFEP_CurrentSaveBMP(caminhoImagem, 600, 400)
 
@@ -657,7 +658,9 @@ Public Class frmFUNCIONARIO_DIGITAIS
 
         Dim digital = New Digital()
         digital.Dedo = _dedoNumero
-        digital.Imagem = Image.FromFile(caminhoImagem)
+        ' Read into memory, so the file is not held open and goes at once.
+        digital.Imagem = Image.FromStream(New MemoryStream(File.ReadAllBytes(caminhoImagem)))
+        File.Delete(caminhoImagem)
         ' This reuses the offset from CriarTemplate, so it must run before _quantidadeCaptura is
         ' incremented in Capturar.
         digital.Template = _template.Skip(_quantidadeCaptura * 498).Take(498).ToArray()
@@ -687,19 +690,21 @@ Public Class frmFUNCIONARIO_DIGITAIS
     Private Sub SalvarDigital()
         Dim temp As New DataTable
         Dim ehInnerRepPlus As Boolean = Modelo = TModelo.InnerRepPlus
+        Dim ehInnerRep As Boolean = Modelo = TModelo.InnerRep
 
         Dim template = ObterTemplateParaSalvar()
 
-        ' The key column is named n_pis for InnerRepPlus and cpf for every other model, with the
-        ' value to match.
-        temp.Columns.Add(If(ehInnerRepPlus, "n_pis", "cpf"), GetType(String))
+        ' The key column is named n_pis for InnerRepPlus, n_identificador for InnerRep and cpf for
+        ' every other model, as FuncionariosDigitais.SalvarDigital reads it, with the value to match.
+        temp.Columns.Add(If(ehInnerRepPlus, "n_pis", If(ehInnerRep, "n_identificador", "cpf")), GetType(String))
         temp.Columns.Add("template", GetType(Byte()))
         temp.Columns.Add("dedo", GetType(String))
 
-        temp.Rows.Add(If(ehInnerRepPlus, _funcionarioPis, _funcionarioCpf), template, _dedoNumero)
+        temp.Rows.Add(If(ehInnerRepPlus, _funcionarioPis, If(ehInnerRep, _funcionarioIdentificador, _funcionarioCpf)), template, _dedoNumero)
 
         Dim digitaisFuncionario As New FuncionariosDigitais
-        digitaisFuncionario.SalvarDigital(temp, "17")
+        ' 16 for InnerRep and 17 for every other model, as AtualizarGridViewDigitais filters.
+        digitaisFuncionario.SalvarDigital(temp, If(ehInnerRep, "16", "17"))
     End Sub
 
     Private Sub FinalizarComunicacaoScanner()

@@ -102,8 +102,13 @@ Public Class FuncionarioDigitaisTelaTestes
         IncluirDigital(PIS, 2, "ana2")
         ' An Inner Rep template (type 16) is not this model's.
         IncluirDigital(PIS, 3, "ana3", "16")
+        ' Another program's file in the temp folder.
+        Dim alheio = Path.Combine(Path.GetTempPath(), "tmp" & Guid.NewGuid().ToString("N").Substring(0, 8) & ".tmp")
+        File.WriteAllText(alheio, "")
 
         Using form = Tela(id)
+            Assert.True(File.Exists(alheio))
+            File.Delete(alheio)
             Assert.Equal("Ana Souza", Campo(Of Label)(form, "lblNOME").Text)
             Assert.Equal("AB", Dedos(form))
             Dim grade = Campo(Of DataGridView)(form, "dgvGRADE")
@@ -141,6 +146,20 @@ Public Class FuncionarioDigitaisTelaTestes
         Assert.Equal({"2", PIS & " - 2", "17"}, dedo2.Take(3).ToArray())
         ' The template to register (498 bytes) is kept as 996 hex digits, in UTF-16.
         Assert.Matches("^[0-9A-F]{996}$", dedo2(3))
+    End Sub
+
+    <Fact>
+    Sub NoInnerRepODedoIncluidoFicaNaGradePeloIdentificador()
+        Dim id = Ana(Gerais.TModelo.InnerRep)
+        Using form = Tela(id)
+            Clicar(form, "btnINCLUIR")
+            For i = 1 To 3
+                Clicar(form, "btnCAPTURAR")
+            Next
+            Clicar(form, "btnCAP_OK")
+            Assert.Equal("A", Dedos(form))
+        End Using
+        Assert.Equal({"1", "101 - 1", "16"}, Digitais()(0).Take(3).ToArray())
     End Sub
 
     <Fact>
