@@ -501,9 +501,9 @@ Public Class Gerais
                 'Horário de Verão
                 UsaHorarioVerao = CBool(Sr.ReadLine)
                 If UsaHorarioVerao Then
-                    VeraoDataIni = Sr.ReadLine
+                    VeraoDataIni = Date.ParseExact(Sr.ReadLine, "dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)
                     VeraoHoraIni = Sr.ReadLine
-                    VeraoDataFim = Sr.ReadLine
+                    VeraoDataFim = Date.ParseExact(Sr.ReadLine, "dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)
                     VeraoHoraFim = Sr.ReadLine
                 Else
                     'move os nullos
@@ -608,9 +608,9 @@ Public Class Gerais
 
             Sw.WriteLine(UsaHorarioVerao.ToString)
             If UsaHorarioVerao Then
-                Sw.WriteLine(VeraoDataIni.ToString("dd/MM/yyyy"))
+                Sw.WriteLine(VeraoDataIni.ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture))
                 Sw.WriteLine(VeraoHoraIni)
-                Sw.WriteLine(VeraoDataFim.ToString("dd/MM/yyyy"))
+                Sw.WriteLine(VeraoDataFim.ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture))
                 Sw.WriteLine(VeraoHoraFim)
             Else
                 Sw.WriteLine("01/01/2001")

@@ -787,12 +787,12 @@ Public Class TopData
     Private Sub MostrarMensagemFuncionariosNaoCadastradosBiometria(ByVal listaFuncionariosNaoCadastrados As List(Of String))
         Dim sb As New StringBuilder
         Dim campoPis As String
-        ' The label follows the clock model: identifier for InnerRep, CPF for V5, and PIS/PASEP
-        ' for every other model.
+        ' The label follows the clock model: identifier for InnerRep, CPF for V5 and InnerPonto4,
+        ' and PIS/PASEP for InnerRepPlus.
         Select Case Modelo
             Case Gerais.TModelo.InnerRep
                 campoPis = "Nº Identificador"
-            Case Gerais.TModelo.InnerRepPlusV5
+            Case Gerais.TModelo.InnerRepPlusV5, Gerais.TModelo.InnerPonto4
                 campoPis = "CPF"
             Case Else
                 campoPis = "Nº PIS/PASEP"

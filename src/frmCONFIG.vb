@@ -240,19 +240,20 @@ Public Class frmCONFIG
         ' overwritten, and a value outside the new Minimum/Maximum makes NumericUpDown throw.
         AjustarCamposBiometria()
 
-        ' Type 0 loads the full set of reader fields. The other type uses only identification,
-        ' timeout and duplicate finger, so its unused fields keep whatever the controls held.
+        ' Both types load the full set of reader fields, since SalvaDados writes them all back.
+        ' The other type uses only identification, timeout and duplicate finger.
+        chkCAPTURA_ADAPTATIVA.Checked = configuracoesBiometriaInner.CapturaAdaptativa
+        chkFILTRO_DIGITAL_LATENTE.Checked = configuracoesBiometriaInner.FiltroDigitalLatente
+
+        txtVERIFICACAO.Value = configuracoesBiometriaInner.Verificacao
+
+        txtLFD.Value = configuracoesBiometriaInner.Lfd
+
         If configuracoesBiometriaInner.BiometriaSelecionada = 0 Then
 
             txtIDENTIFICACAO.Value = configuracoesBiometriaInner.Identificacao
             txtTIMEOUT.Value = configuracoesBiometriaInner.TimeOut
 
-            chkCAPTURA_ADAPTATIVA.Checked = configuracoesBiometriaInner.CapturaAdaptativa
-            chkFILTRO_DIGITAL_LATENTE.Checked = configuracoesBiometriaInner.FiltroDigitalLatente
-
-            txtVERIFICACAO.Value = configuracoesBiometriaInner.Verificacao
-
-            txtLFD.Value = configuracoesBiometriaInner.Lfd
             chkDEDO_DUPLICADO.Checked = False
         Else
 
@@ -837,6 +838,10 @@ Public Class frmCONFIG
     Private Sub btnRECEBER_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRECEBER.Click
         Dim retorno As Boolean
 
+        ' The form is saved first, because the v5 check and LerTipoBiometria take model, port,
+        ' network type, CPF, IP, key and ICMP from Gerais rather than from the controls.
+        If SalvaDados() = False Then Exit Sub
+
         If Gerais.Modelo = TModelo.InnerRepPlusV5 Then
             ' For the v5 model the communication data is checked first, and the read is abandoned
             ' if the check fails.
@@ -844,10 +849,6 @@ Public Class frmCONFIG
                 Exit Sub
             End If
         End If
-
-        ' The form is saved before the read, because LerTipoBiometria takes port, network type,
-        ' CPF, IP, key and ICMP from Gerais rather than from the controls.
-        If SalvaDados() = False Then Exit Sub
 
         Me.pnlCOMUNICANDO.Visible = True
         ' retorno is captured by the lambda and read only after IsAlive turns false, so the value

@@ -304,6 +304,11 @@ Public Class frmRECEBER
                 encerrado = True
             End If
 
+            If status = 5 Then
+                Gerais.Mensagem("Não foi possível realizar a conexão com o equipamento", MsgBoxStyle.Critical)
+                Return
+            End If
+
         End While
 
         RepComunic.FinalizaLeitura()

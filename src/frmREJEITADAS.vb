@@ -35,37 +35,35 @@ Public Class frmREJEITADAS
             Me.btnSALVAR.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
-            ' An error while writing ends the save without a message. The cursor and the button
-            ' are restored either way.
+            ' An error while writing ends the save with a message, and the file is closed. The
+            ' cursor and the button are restored either way.
             Try
-                Dim Arquivo As System.IO.StreamWriter
-                Arquivo = New System.IO.StreamWriter(ArquivoTexto.FileName)
+                Using Arquivo As New System.IO.StreamWriter(ArquivoTexto.FileName)
 
-                With dtREJEITADOS
+                    With dtREJEITADOS
 
-                    ' Fixed-width lines: identifier padded to 20, name to 100, document to 20,
-                    ' each followed by a space, then the reason. PadRight never truncates, so
-                    ' longer values shift the later columns.
-                    For x = 0 To (.Rows.Count - 1)
-                        LinhaTexto = .Rows(x)("n_identificador").ToString.PadRight(20)
-                        Arquivo.Write(LinhaTexto)
-                        Arquivo.Write(" ")
-                        LinhaTexto = .Rows(x)("nome").ToString.PadRight(100)
-                        Arquivo.Write(LinhaTexto)
-                        Arquivo.Write(" ")
-                        LinhaTexto = .Rows(x)("documento").ToString.PadRight(20)
-                        Arquivo.Write(LinhaTexto)
-                        Arquivo.Write(" ")
-                        Arquivo.Write(.Rows(x)("motivo"))
-                        Arquivo.WriteLine()
-                    Next x
+                        ' Fixed-width lines: identifier padded to 20, name to 100, document to 20,
+                        ' each followed by a space, then the reason. PadRight never truncates, so
+                        ' longer values shift the later columns.
+                        For x = 0 To (.Rows.Count - 1)
+                            LinhaTexto = .Rows(x)("n_identificador").ToString.PadRight(20)
+                            Arquivo.Write(LinhaTexto)
+                            Arquivo.Write(" ")
+                            LinhaTexto = .Rows(x)("nome").ToString.PadRight(100)
+                            Arquivo.Write(LinhaTexto)
+                            Arquivo.Write(" ")
+                            LinhaTexto = .Rows(x)("documento").ToString.PadRight(20)
+                            Arquivo.Write(LinhaTexto)
+                            Arquivo.Write(" ")
+                            Arquivo.Write(.Rows(x)("motivo"))
+                            Arquivo.WriteLine()
+                        Next x
 
-                End With
+                    End With
 
-                Arquivo.Close()
-                Arquivo.Dispose()
+                End Using
             Catch ex As Exception
-
+                Gerais.Mensagem("Não foi possível salvar o arquivo" & vbNewLine & ex.Message, MsgBoxStyle.Exclamation)
             End Try
 
             ArquivoTexto.Dispose()

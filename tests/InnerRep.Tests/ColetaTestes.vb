@@ -93,9 +93,11 @@ Public Class ColetaTestes
             Assert.Equal("Nitgen", Campo(Of TextBox)(tela, "txtTIPO_BIOMETRIA").Text)
             Assert.Equal(8D, Campo(Of NumericUpDown)(tela, "txtIDENTIFICACAO").Value)
 
+            ' The address on the screen, not the one saved before, is the one tried (the v5 checks it first).
             Campo(Of TextBox)(tela, "txtIP").Text = "192.0.2.1"
             Assert.Empty(ResponderCaixas(receber))
-            Assert.EndsWith("Erro ao ler tipo de biometria" & Environment.NewLine, Mensagens())
+            Assert.EndsWith(If(modelo = Gerais.TModelo.InnerRepPlusV5, "Erro ao ler informações do equipamento, verifique as conexões de rede",
+                               "Erro ao ler tipo de biometria") & Environment.NewLine, Mensagens())
         End Using
     End Sub
 
