@@ -62,10 +62,10 @@ Public Class TopData
         retorno = innerRepPlus.DefinirParametrosComunicacao(CpfResponsavel, IpComunicacao, ChaveComu, DesativarICMP)
 
 
-        ' Return 6 from DefinirParametrosComunicacao is reported as an invalid CPF, and any other
+        ' ERRO_CPF_INVALIDO from DefinirParametrosComunicacao is reported as an invalid CPF, and any other
         ' non-zero value as a general setup failure. The empty check above stops a missing CPF
         ' before the SDK is called.
-        If retorno = 6 Then
+        If retorno = ERRO_CPF_INVALIDO Then
             Gerais.Mensagem("CPF Utilizado para Comunicação Inválido", MsgBoxStyle.Exclamation)
             Return False
         ElseIf retorno <> 0 Then
@@ -127,7 +127,7 @@ Public Class TopData
 
         Dim retorno As Integer = innerRepPlus.DefinirParametrosComunicacao(CpfResponsavel, IpComunicacao, ChaveComu, DesativarICMP)
 
-        If retorno = 6 Then
+        If retorno = ERRO_CPF_INVALIDO Then
             Gerais.Mensagem("CPF Utilizado para Comunicação Inválido", MsgBoxStyle.Exclamation)
             Return False
         ElseIf retorno <> 0 Then
@@ -197,7 +197,7 @@ Public Class TopData
 
         Dim retorno As Integer = innerRepPlus.DefinirParametrosComunicacao(CpfResponsavel, IpComunicacao, ChaveComu, DesativarICMP)
 
-        If retorno = 6 Then
+        If retorno = ERRO_CPF_INVALIDO Then
             Gerais.Mensagem("CPF Utilizado para Comunicação Inválido", MsgBoxStyle.Exclamation)
             Return False
         ElseIf retorno <> 0 Then
@@ -265,7 +265,7 @@ Public Class TopData
 
         Dim retorno As Integer = innerRepPlus.DefinirParametrosComunicacao(CpfResponsavel, IpComunicacao, ChaveComu, DesativarICMP)
 
-        If retorno = 6 Then
+        If retorno = ERRO_CPF_INVALIDO Then
             Gerais.Mensagem("CPF Utilizado para Comunicação Inválido", MsgBoxStyle.Exclamation)
             Return False
         ElseIf retorno <> 0 Then
@@ -273,13 +273,11 @@ Public Class TopData
             Return False
         End If
 
-        Dim tamBiometria As Integer = configuracoesBiometriaInner.BiometriaSelecionada
-
         innerRepPlus.InicializarListaBio()
-        ' Zero selects the plain include calls, and any other value of BiometriaSelecionada
+        ' Nitgen selects the plain include calls, and any other value of BiometriaSelecionada
         ' selects the LC variants. The choice is made once for the whole list, so every template
         ' in one send goes out in the same format.
-        If tamBiometria = 0 Then
+        If configuracoesBiometriaInner.BiometriaSelecionada = TipoBiometria.Nitgen Then
 
             For Each Biometria In biometrias
                 ' A blank Template2 sends Template1 alone, a blank Template1 sends Template2
@@ -422,7 +420,7 @@ Public Class TopData
 
         Dim retorno As Integer = innerRepPlus.DefinirParametrosComunicacao(CpfResponsavel, IpComunicacao, ChaveComu, DesativarICMP)
 
-        If retorno = 6 Then
+        If retorno = ERRO_CPF_INVALIDO Then
             Gerais.Mensagem("CPF Utilizado para Comunicação Inválido", MsgBoxStyle.Exclamation)
             Return
         End If
@@ -518,11 +516,11 @@ Public Class TopData
         ' two rows adjacent and have an even row count; with 3 rows, the second pass asks for row
         ' 3, which does not exist. The identifier on row ix + 1 is never read.
         For ix As Integer = 0 To listaBiometrias.Rows.Count - 1 Step 2
-            Dim val1 As String = listaBiometrias.Rows(ix)("n_identificador")
-            Dim val2 As String = listaBiometrias.Rows(ix)("template")
-            Dim val3 As String = listaBiometrias.Rows(ix + 1)("template")
+            Dim identificador As String = listaBiometrias.Rows(ix)("n_identificador")
+            Dim template1 As String = listaBiometrias.Rows(ix)("template")
+            Dim template2 As String = listaBiometrias.Rows(ix + 1)("template")
 
-            If m_innerRep.IncluiUsuarioListaBio(val1, val2, val3) <> 0 Then
+            If m_innerRep.IncluiUsuarioListaBio(identificador, template1, template2) <> 0 Then
                 Gerais.Mensagem("Erro ao enviar biometrias.", MsgBoxStyle.Critical)
                 Return False
             End If
@@ -554,16 +552,16 @@ Public Class TopData
             End If
 
             ' The identifier is read from the current position before its result.
-            Dim Pis As String = m_innerRep.LeIdBiometria()
+            Dim identificador As String = m_innerRep.LeIdBiometria()
             ' Same result codes as the Plus send: 1 registered, 4 resend, 5 employee missing on
             ' the clock, 6 clock full, anything else aborts.
             Select Case m_innerRep.LeResultadoId()
                 Case 1
                     ' Cadastrado com sucesso
                 Case 4
-                    listaNaoEnviados.Add(Pis)
+                    listaNaoEnviados.Add(identificador)
                 Case 5
-                    listaFuncionariosBiometriaNaoCadastradas.Add(Pis)
+                    listaFuncionariosBiometriaNaoCadastradas.Add(identificador)
                 Case 6
                     Gerais.Mensagem("O equipamento atingiu o limite de biometrias.", MsgBoxStyle.Exclamation)
                     Return False
@@ -588,8 +586,8 @@ Public Class TopData
             ' template of each person is added twice, so the pair stays aligned and the second
             ' finger is not sent again.
             For ix As Integer = 0 To listaBiometrias.Rows.Count - 1 Step 2
-                For Each Pis As String In listaNaoEnviados
-                    If CStr(listaBiometrias.Rows(ix)("n_identificador")) = Pis Then
+                For Each identificador As String In listaNaoEnviados
+                    If CStr(listaBiometrias.Rows(ix)("n_identificador")) = identificador Then
                         'DUPLICA O Dedo para reenvio
                         dt.Rows.Add(CStr(listaBiometrias.Rows(ix)("n_identificador")), CStr(listaBiometrias.Rows(ix)("template")))
                         dt.Rows.Add(CStr(listaBiometrias.Rows(ix)("n_identificador")), CStr(listaBiometrias.Rows(ix)("template")))
@@ -776,8 +774,8 @@ Public Class TopData
                 Return False
             End If
 
-            Dim Pis As String = m_innerRep.LeIdBiometria()
-            tabelaDigitais.Rows.Add(Pis, m_funcionariosDigitais.RetornarNomeFuncionario(Pis))
+            Dim identificador As String = m_innerRep.LeIdBiometria()
+            tabelaDigitais.Rows.Add(identificador, m_funcionariosDigitais.RetornarNomeFuncionario(identificador))
         Next
 
         Return True
@@ -1186,7 +1184,7 @@ Public Class TopData
         End If
 
         Dim retorno As Integer = innerPonto4.DefinirParametrosComunicacao(CpfResponsavel, IpComunicacao, ChaveComu, DesativarICMP)
-        If retorno = 6 Then
+        If retorno = ERRO_CPF_INVALIDO Then
             Gerais.Mensagem("CPF Utilizado para Comunicação Inválido", MsgBoxStyle.Exclamation)
             Return False
         ElseIf retorno <> 0 Then
@@ -1249,7 +1247,7 @@ Public Class TopData
 
         retorno = innerPonto4.DefinirParametrosComunicacao(CpfResponsavel, IpComunicacao, ChaveComu, DesativarICMP)
 
-        If retorno = 6 Then
+        If retorno = ERRO_CPF_INVALIDO Then
             Gerais.Mensagem("CPF Utilizado para Comunicação Inválido", MsgBoxStyle.Exclamation)
             Return False
         ElseIf retorno <> 0 Then
@@ -1296,7 +1294,7 @@ Public Class TopData
 
         Dim retorno As Integer = innerPonto4.DefinirParametrosComunicacao(CpfResponsavel, IpComunicacao, ChaveComu, DesativarICMP)
 
-        If retorno = 6 Then
+        If retorno = ERRO_CPF_INVALIDO Then
             Gerais.Mensagem("CPF Utilizado para Comunicação Inválido", MsgBoxStyle.Exclamation)
             Return False
         ElseIf retorno <> 0 Then
