@@ -92,17 +92,17 @@ Public Class frmMANUTENCAO_DIGITAL
         End If
 
         Dim listaIds As List(Of String)
-        Dim temporario As Boolean
+        Dim sucesso As Boolean
         Dim destino As DelegateComunicacao
 
         listaIds = New List(Of String)
-        temporario = False
+        sucesso = False
 
         lblINFO.Text = "Apagando biometrias"
         HabilitarBotoes(False)
         Application.DoEvents()
 
-        ' With no selected rows nothing is sent. temporario stays False and only the buttons are
+        ' With no selected rows nothing is sent. sucesso stays False and only the buttons are
         ' reset.
         If dgvDIGITAIS_EQUIPAMENTO.SelectedRows.Count > 0 Then
 
@@ -115,14 +115,14 @@ Public Class frmMANUTENCAO_DIGITAL
                     For Each linha As DataGridViewRow In dgvDIGITAIS_EQUIPAMENTO.SelectedRows
                         listaIds.Add(linha.Cells("n_identificador").Value.ToString)
                     Next
-                    destino = New DelegateComunicacao(Sub() temporario = m_topdata.ExcluirDigitaisInnerRep(listaIds))
+                    destino = New DelegateComunicacao(Sub() sucesso = m_topdata.ExcluirDigitaisInnerRep(listaIds))
                     ' Runs the device call on a thread-pool thread, and the callback calls
-                    ' EndInvoke to release the call's result object. The lambda writes temporario
+                    ' EndInvoke to release the call's result object. The lambda writes sucesso
                     ' through the closure, so it is read only after this wait ends.
                     Dim ar As IAsyncResult = destino.BeginInvoke(Sub(resultado) destino.EndInvoke(resultado), Nothing)
                     ' Polls every 100 ms with DoEvents so the form repaints and the Cancel panel
                     ' stays clickable. The wait also ends when Cancelou is set, even if the
-                    ' background call is still running; in that case temporario is not used.
+                    ' background call is still running; in that case sucesso is not used.
                     Do Until ar.IsCompleted Or m_topdata.Cancelou
                         Threading.Thread.Sleep(100)
                         Application.DoEvents()
@@ -131,7 +131,7 @@ Public Class frmMANUTENCAO_DIGITAL
                     For Each linha As DataGridViewRow In dgvDIGITAIS_EQUIPAMENTO.SelectedRows
                         listaIds.Add(linha.Cells("n_pis").Value.ToString)
                     Next
-                    destino = New DelegateComunicacao(Sub() temporario = m_topdata.ExcluirDigitaisInnerRepPlus(listaIds))
+                    destino = New DelegateComunicacao(Sub() sucesso = m_topdata.ExcluirDigitaisInnerRepPlus(listaIds))
                     Dim ar As IAsyncResult = destino.BeginInvoke(Sub(resultado) destino.EndInvoke(resultado), Nothing)
                     Do Until ar.IsCompleted Or m_topdata.Cancelou
                         Threading.Thread.Sleep(100)
@@ -141,7 +141,7 @@ Public Class frmMANUTENCAO_DIGITAL
                     For Each linha As DataGridViewRow In dgvDIGITAIS_EQUIPAMENTO.SelectedRows
                         listaIds.Add(Somente_Numeros(linha.Cells("cpf").Value.ToString))
                     Next
-                    destino = New DelegateComunicacao(Sub() temporario = m_topdata.ExcluirDigitaisInnerRepPlusV5(listaIds))
+                    destino = New DelegateComunicacao(Sub() sucesso = m_topdata.ExcluirDigitaisInnerRepPlusV5(listaIds))
                     Dim ar As IAsyncResult = destino.BeginInvoke(Sub(resultado) destino.EndInvoke(resultado), Nothing)
                     Do Until ar.IsCompleted Or m_topdata.Cancelou
                         Threading.Thread.Sleep(100)
@@ -151,7 +151,7 @@ Public Class frmMANUTENCAO_DIGITAL
                     For Each linha As DataGridViewRow In dgvDIGITAIS_EQUIPAMENTO.SelectedRows
                         listaIds.Add(Somente_Numeros(linha.Cells("cpf").Value.ToString))
                     Next
-                    destino = New DelegateComunicacao(Sub() temporario = m_topdata.ExcluirDigitaisInnerPonto4(listaIds))
+                    destino = New DelegateComunicacao(Sub() sucesso = m_topdata.ExcluirDigitaisInnerPonto4(listaIds))
                     Dim ar As IAsyncResult = destino.BeginInvoke(Sub(resultado) destino.EndInvoke(resultado), Nothing)
                     Do Until ar.IsCompleted Or m_topdata.Cancelou
                         Threading.Thread.Sleep(100)
@@ -169,7 +169,7 @@ Public Class frmMANUTENCAO_DIGITAL
 
         Else
 
-            If temporario Then
+            If sucesso Then
                 AtualizaListaDigitaisEquipamento()
             End If
 
@@ -194,13 +194,13 @@ Public Class frmMANUTENCAO_DIGITAL
         End If
 
         Dim listaIds As List(Of String)
-        Dim listaInidsNaoCadastrados As List(Of String)
-        Dim temporario As Boolean
+        Dim listaIdsNaoCadastrados As List(Of String)
+        Dim sucesso As Boolean
         Dim destino As DelegateComunicacao
 
         listaIds = New List(Of String)
-        listaInidsNaoCadastrados = New List(Of String)
-        temporario = False
+        listaIdsNaoCadastrados = New List(Of String)
+        sucesso = False
 
         lblINFO.Text = "Recebendo biometrias"
         HabilitarBotoes(False)
@@ -229,13 +229,13 @@ Public Class frmMANUTENCAO_DIGITAL
                         If m_funcionariosDigitais.VerificarNIdentificador(valor) Then
                             listaIds.Add(valor)
                         Else
-                            listaInidsNaoCadastrados.Add(valor)
+                            listaIdsNaoCadastrados.Add(valor)
                         End If
                     Next
-                    ' When no selected id is registered, no call is made. temporario stays False
+                    ' When no selected id is registered, no call is made. sucesso stays False
                     ' and the system list is not reloaded.
                     If listaIds.Count > 0 Then
-                        destino = New DelegateComunicacao(Sub() temporario = m_topdata.ReceberDigitaisInnerRep(listaIds))
+                        destino = New DelegateComunicacao(Sub() sucesso = m_topdata.ReceberDigitaisInnerRep(listaIds))
                         Dim ar As IAsyncResult = destino.BeginInvoke(Sub(resultado) destino.EndInvoke(resultado), Nothing)
                         Do Until ar.IsCompleted Or m_topdata.Cancelou
                             Threading.Thread.Sleep(100)
@@ -249,11 +249,11 @@ Public Class frmMANUTENCAO_DIGITAL
                         If m_funcionariosDigitais.VerificarPis(valor) Then
                             listaIds.Add(valor)
                         Else
-                            listaInidsNaoCadastrados.Add(valor)
+                            listaIdsNaoCadastrados.Add(valor)
                         End If
                     Next
                     If listaIds.Count > 0 Then
-                        destino = New DelegateComunicacao(Sub() temporario = m_topdata.ReceberDigitaisInnerRepPlus(listaIds))
+                        destino = New DelegateComunicacao(Sub() sucesso = m_topdata.ReceberDigitaisInnerRepPlus(listaIds))
                         Dim ar As IAsyncResult = destino.BeginInvoke(Sub(resultado) destino.EndInvoke(resultado), Nothing)
                         Do Until ar.IsCompleted Or m_topdata.Cancelou
                             Threading.Thread.Sleep(100)
@@ -267,11 +267,11 @@ Public Class frmMANUTENCAO_DIGITAL
                         If m_funcionariosDigitais.VerificarCpf(valor) Then
                             listaIds.Add(valor)
                         Else
-                            listaInidsNaoCadastrados.Add(valor)
+                            listaIdsNaoCadastrados.Add(valor)
                         End If
                     Next
                     If listaIds.Count > 0 Then
-                        destino = New DelegateComunicacao(Sub() temporario = m_topdata.ReceberDigitaisInnerRepPlusV5(listaIds))
+                        destino = New DelegateComunicacao(Sub() sucesso = m_topdata.ReceberDigitaisInnerRepPlusV5(listaIds))
                         Dim ar As IAsyncResult = destino.BeginInvoke(Sub(resultado) destino.EndInvoke(resultado), Nothing)
                         Do Until ar.IsCompleted Or m_topdata.Cancelou
                             Threading.Thread.Sleep(100)
@@ -285,11 +285,11 @@ Public Class frmMANUTENCAO_DIGITAL
                         If m_funcionariosDigitais.VerificarCpf(valor) Then
                             listaIds.Add(valor)
                         Else
-                            listaInidsNaoCadastrados.Add(valor)
+                            listaIdsNaoCadastrados.Add(valor)
                         End If
                     Next
                     If listaIds.Count > 0 Then
-                        destino = New DelegateComunicacao(Sub() temporario = m_topdata.ReceberDigitaisInnerPonto4(listaIds))
+                        destino = New DelegateComunicacao(Sub() sucesso = m_topdata.ReceberDigitaisInnerPonto4(listaIds))
                         Dim ar As IAsyncResult = destino.BeginInvoke(Sub(resultado) destino.EndInvoke(resultado), Nothing)
                         Do Until ar.IsCompleted Or m_topdata.Cancelou
                             Threading.Thread.Sleep(100)
@@ -301,15 +301,15 @@ Public Class frmMANUTENCAO_DIGITAL
         End If
 
         ' The warning is skipped after a cancel.
-        If listaInidsNaoCadastrados.Count > 0 And Not m_topdata.Cancelou Then
-            MostrarMensagemFuncionariosNaoCadastrados(listaInidsNaoCadastrados)
+        If listaIdsNaoCadastrados.Count > 0 And Not m_topdata.Cancelou Then
+            MostrarMensagemFuncionariosNaoCadastrados(listaIdsNaoCadastrados)
         End If
 
         If m_topdata.Cancelou Then
             m_topdata.Cancelou = False
         Else
 
-            If temporario Then
+            If sucesso Then
                 ' Received templates go into the database, so it is the system list that is
                 ' reloaded.
                 AtualizaListaDigitaisSistema()
@@ -330,13 +330,13 @@ Public Class frmMANUTENCAO_DIGITAL
     Private Sub btnENVIAR_Click(ByVal sender As Object, _
                                 ByVal e As EventArgs) Handles btnENVIAR.Click
 
-        Dim temporario As Boolean
+        Dim sucesso As Boolean
 
         If dgvDIGITAIS_SISTEMA.SelectedRows.Count = 0 Then
             Exit Sub
         End If
 
-        temporario = False
+        sucesso = False
 
         lblINFO.Text = "Enviando biometrias"
         HabilitarBotoes(False)
@@ -364,7 +364,7 @@ Public Class frmMANUTENCAO_DIGITAL
                     tabela.Rows.Add(linha.Cells("n_identificador").Value, linha.Cells("template").Value)
                 Next
 
-                Dim destino As New DelegateComunicacao(Sub() temporario = m_topdata.EnviarDigitaisInnerRep(tabela))
+                Dim destino As New DelegateComunicacao(Sub() sucesso = m_topdata.EnviarDigitaisInnerRep(tabela))
                 Dim ar As IAsyncResult = destino.BeginInvoke(Sub(resultado) destino.EndInvoke(resultado), Nothing)
                 Do Until ar.IsCompleted Or m_topdata.Cancelou
                     Threading.Thread.Sleep(100)
@@ -402,7 +402,7 @@ Public Class frmMANUTENCAO_DIGITAL
 
                 Next
 
-                Dim destino As New DelegateComunicacao(Sub() temporario = m_topdata.EnviarDigitaisInnerRepPlus(dicBiometrias))
+                Dim destino As New DelegateComunicacao(Sub() sucesso = m_topdata.EnviarDigitaisInnerRepPlus(dicBiometrias))
                 Dim ar As IAsyncResult = destino.BeginInvoke(Sub(resultado) destino.EndInvoke(resultado), Nothing)
                 Do Until ar.IsCompleted Or m_topdata.Cancelou
                     Threading.Thread.Sleep(100)
@@ -436,7 +436,7 @@ Public Class frmMANUTENCAO_DIGITAL
 
                 Next
 
-                Dim destino As New DelegateComunicacao(Sub() temporario = m_topdata.EnviarDigitaisInnerRepPlusV5(dicBiometrias))
+                Dim destino As New DelegateComunicacao(Sub() sucesso = m_topdata.EnviarDigitaisInnerRepPlusV5(dicBiometrias))
                 Dim ar As IAsyncResult = destino.BeginInvoke(Sub(resultado) destino.EndInvoke(resultado), Nothing)
                 Do Until ar.IsCompleted Or m_topdata.Cancelou
                     Threading.Thread.Sleep(100)
@@ -469,7 +469,7 @@ Public Class frmMANUTENCAO_DIGITAL
 
                 Next
 
-                Dim destino As New DelegateComunicacao(Sub() temporario = m_topdata.EnviarDigitaisInnerPonto4(dicBiometrias))
+                Dim destino As New DelegateComunicacao(Sub() sucesso = m_topdata.EnviarDigitaisInnerPonto4(dicBiometrias))
                 Dim ar As IAsyncResult = destino.BeginInvoke(Sub(resultado) destino.EndInvoke(resultado), Nothing)
                 Do Until ar.IsCompleted Or m_topdata.Cancelou
                     Threading.Thread.Sleep(100)
@@ -482,7 +482,7 @@ Public Class frmMANUTENCAO_DIGITAL
         If m_topdata.Cancelou Then
             m_topdata.Cancelou = False
         Else
-            If temporario Then
+            If sucesso Then
                 ' Sent templates land on the device, so the equipment list is reloaded.
                 AtualizaListaDigitaisEquipamento()
             End If
@@ -583,9 +583,9 @@ Public Class frmMANUTENCAO_DIGITAL
             ' Uses the same type code as AtualizaListaDigitaisSistema: 16 for InnerRep and 17 for
             ' every other model.
             If Modelo = Gerais.TModelo.InnerRep Then
-                tipo = "16"
+                tipo = TopData.TIPO_BIOMETRIA_INNERREP
             Else
-                tipo = "17"
+                tipo = TopData.TIPO_BIOMETRIA_INNERREPPLUS
             End If
 
             ' Rows are deleted one at a time. The Cancelou check below stops between rows, not
@@ -651,9 +651,9 @@ Public Class frmMANUTENCAO_DIGITAL
             ' Uses 16 for InnerRep and 17 for every other model. The local delete uses the same
             ' mapping.
             If Modelo = Gerais.TModelo.InnerRep Then
-                Me.dgvDIGITAIS_SISTEMA.DataSource = m_funcionariosDigitais.ListarDigitais("16")
+                Me.dgvDIGITAIS_SISTEMA.DataSource = m_funcionariosDigitais.ListarDigitais(TopData.TIPO_BIOMETRIA_INNERREP)
             Else
-                Me.dgvDIGITAIS_SISTEMA.DataSource = m_funcionariosDigitais.ListarDigitais("17")
+                Me.dgvDIGITAIS_SISTEMA.DataSource = m_funcionariosDigitais.ListarDigitais(TopData.TIPO_BIOMETRIA_INNERREPPLUS)
             End If
 
         Catch ex As Exception
@@ -742,11 +742,11 @@ Public Class frmMANUTENCAO_DIGITAL
 
     Private Sub AtualizaListaDigitaisEquipamento()
 
-        Dim temporario As Boolean
+        Dim sucesso As Boolean
         Dim tabela As DataTable
         Dim destino As DelegateComunicacao
 
-        temporario = False
+        sucesso = False
         ' The background call fills this table in place. It is bound to the grid only if the call
         ' returns True and was not cancelled.
         tabela = New DataTable()
@@ -758,14 +758,14 @@ Public Class frmMANUTENCAO_DIGITAL
 
         Select Case Modelo
             Case Gerais.TModelo.InnerRep
-                destino = New DelegateComunicacao(Sub() temporario = m_topdata.ListarDigitaisInnerRep(tabela))
+                destino = New DelegateComunicacao(Sub() sucesso = m_topdata.ListarDigitaisInnerRep(tabela))
             Case Gerais.TModelo.InnerRepPlus
-                destino = New DelegateComunicacao(Sub() temporario = m_topdata.ListarDigitaisInnerRepPlus(tabela))
+                destino = New DelegateComunicacao(Sub() sucesso = m_topdata.ListarDigitaisInnerRepPlus(tabela))
             Case Gerais.TModelo.InnerPonto4
-                destino = New DelegateComunicacao(Sub() temporario = m_topdata.ListarDigitaisInnerPonto4(tabela))
+                destino = New DelegateComunicacao(Sub() sucesso = m_topdata.ListarDigitaisInnerPonto4(tabela))
             ' Covers InnerRepPlusV5 and any other model value.
             Case Else
-                destino = New DelegateComunicacao(Sub() temporario = m_topdata.ListarDigitaisInnerRepPlusV5(tabela))
+                destino = New DelegateComunicacao(Sub() sucesso = m_topdata.ListarDigitaisInnerRepPlusV5(tabela))
 
         End Select
 
@@ -780,7 +780,7 @@ Public Class frmMANUTENCAO_DIGITAL
             m_topdata.Cancelou = False
         Else
 
-            If temporario Then
+            If sucesso Then
                 PreencheTabelaEquipamento(tabela)
             End If
 
@@ -925,7 +925,7 @@ Public Class frmMANUTENCAO_DIGITAL
 
         ' An empty identifier, which a DBNull cell also gives, leaves the current selection
         ' unchanged instead of selecting every blank row.
-        If (nIdentificador.ToString.Length = 0) Then
+        If (nIdentificador.Length = 0) Then
             Exit Sub
         End If
 
@@ -937,8 +937,6 @@ Public Class frmMANUTENCAO_DIGITAL
                 grade.Rows(i).Selected = False
             End If
         Next
-
-        Dim total = grade.SelectedRows.Count
 
     End Sub
 
