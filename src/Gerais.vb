@@ -3,13 +3,13 @@ Public Class Gerais
 #Region "Propriedades"
 
     ''' <summary>
-    ''' Variável de Contrução de relatório Assinatura
+    ''' Número do equipamento (o NNNNN de repNNNNN.ini)
     ''' </summary>
     Public Shared EquipamentoNumero As Int32
 
 
     ''' <summary>
-    ''' Caminho onde está o FlashDisk
+    ''' Pasta de dados (PASTA da linha de comando)
     ''' </summary>
     Public Shared AppPath As String
 
@@ -198,9 +198,8 @@ Public Class Gerais
 
     Shared ReadOnly Property IpComunicacao As String
         Get
-            Dim ip As String = Gerais.IP
-            Dim ipprefer As Net.IPAddress = Nothing
-            Return If(Not Net.IPAddress.TryParse(ip, ipprefer), Net.Dns.GetHostEntry(Gerais.IP).AddressList(0).ToString(), Gerais.IP)
+            Dim enderecoIp As Net.IPAddress = Nothing
+            Return If(Not Net.IPAddress.TryParse(Gerais.IP, enderecoIp), Net.Dns.GetHostEntry(Gerais.IP).AddressList(0).ToString(), Gerais.IP)
         End Get
     End Property
 

@@ -11,8 +11,8 @@ Public Class HamsterException
     ''' Stores the message mapped from the code. Any code outside the list, including zero or
     ''' positive values, becomes "Erro desconhecido".
     ''' </summary>
-    Public Sub New(ByVal mensagem As Int32)
-        MyBase.New(MensagemErro(mensagem))
+    Public Sub New(ByVal erro As Int32)
+        MyBase.New(MensagemErro(erro))
     End Sub
 
     Public Sub New(ByVal mensagem As String)

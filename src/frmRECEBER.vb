@@ -50,7 +50,7 @@ Public Class frmRECEBER
 
         RepComunic.DefinirModeloRede(Gerais.TipoRede)
 
-        ' An empty CPF is rejected before calling the SDK. SDK code 6 reports the same problem.
+        ' An empty CPF is rejected before calling the SDK. SDK code ERRO_CPF_INVALIDO reports the same problem.
         If String.IsNullOrEmpty(Gerais.CpfResponsavel) Then
             Gerais.Mensagem("CPF Utilizado para Comunicação Inválido", MsgBoxStyle.Exclamation)
             Return
@@ -59,7 +59,7 @@ Public Class frmRECEBER
         Select Case RepComunic.DefinirParametrosComunicacao(Gerais.CpfResponsavel, Gerais.IpComunicacao, Gerais.ChaveComu, Gerais.DesativarICMP)
             Case 0
                 ' metodo executado com sucesso
-            Case 6
+            Case Gerais.ERRO_CPF_INVALIDO
                 Gerais.Mensagem("CPF Utilizado para Comunicação Inválido", MsgBoxStyle.Exclamation)
                 Return
             Case Else
