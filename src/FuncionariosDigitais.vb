@@ -77,16 +77,16 @@ Public Class FuncionariosDigitais
         Dim dba As IDBConnection = (New BancoDeDados).RetornaConexao()
         Dim id As Integer = 0
         Dim codigoCompleto As String
-        Dim campoNIdentificador As String
+        Dim campoChave As String
 
         ' InnerRep keys on n_identificador, InnerRepPlus on n_pis, and any other model on cpf. The
         ' same name is used for the Lista column and the funcionarios column.
         If Gerais.Modelo = Gerais.TModelo.InnerRep Then
-            campoNIdentificador = "n_identificador"
+            campoChave = "n_identificador"
         ElseIf Gerais.Modelo = Gerais.TModelo.InnerRepPlus Then
-            campoNIdentificador = "n_pis"
+            campoChave = "n_pis"
         Else
-            campoNIdentificador = "cpf"
+            campoChave = "cpf"
         End If
 
         m_cancelado = False
@@ -94,7 +94,7 @@ Public Class FuncionariosDigitais
         For Each row As DataRow In Lista.Rows
             ' Single quotes are doubled so the value stays inside the SQL literal. When several
             ' employees share the key, the first id returned is used.
-            Using tabela As DataTable = dba.RetornaTabela("select id from funcionarios where " & campoNIdentificador & " = '" & Replace(row(campoNIdentificador).ToString, "'", "''") & "'", 0)
+            Using tabela As DataTable = dba.RetornaTabela("select id from funcionarios where " & campoChave & " = '" & Replace(row(campoChave).ToString, "'", "''") & "'", 0)
                 If tabela.Rows.Count > 0 Then
                     id = CInt(tabela.Rows(0)("id"))
                 Else
@@ -104,7 +104,7 @@ Public Class FuncionariosDigitais
 
             ' Code format is key, " - ", finger, for example "12345 - 3". ExcluirDigital only
             ' deletes by a code in this same format.
-            codigoCompleto = CStr(row(campoNIdentificador)) & " - " & CStr(row("dedo"))
+            codigoCompleto = CStr(row(campoChave)) & " - " & CStr(row("dedo"))
 
             ' Deleting the employee's row with this code first makes a repeated save replace the
             ' template instead of duplicating it. This delete does not filter on tipo_biometria.
@@ -116,8 +116,8 @@ Public Class FuncionariosDigitais
             dba.Inicia_Insert("funcionarios_digitais")
 
             dba.Insere_Campo("funcionario_id", id, TiposCampos.Inteiro)
-            Dim teste As Byte() = CType(row("template"), Byte())
-            dba.Insere_Campo("template", teste, TiposCampos.BLOB)
+            Dim template As Byte() = CType(row("template"), Byte())
+            dba.Insere_Campo("template", template, TiposCampos.BLOB)
             dba.Insere_Campo("dedo", row("dedo"), TiposCampos.Inteiro)
             dba.Insere_Campo("template_codigo", codigoCompleto, TiposCampos.Text)
             dba.Insere_Campo("tipo_biometria", tipoBiometria, TiposCampos.Inteiro)

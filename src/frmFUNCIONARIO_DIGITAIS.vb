@@ -24,7 +24,7 @@ Public Class frmFUNCIONARIO_DIGITAIS
     ''' </summary>
     Private Const LIMITE_MAXIMO_DIGITAIS_EQUIPAMENTO As Integer = 2
     ''' <summary>
-    ''' At most three captures per finger. Capturar refuses more.
+    ''' At most three captures per finger. btnCAPTURAR_Click refuses more.
     ''' </summary>
     Private Const LIMITE_MAXIMO_DIGITAIS_CAPTURADAS_POR_DEDO As Integer = 3
     Private Const QUANTIDADE_CAPTURA_DIGITAL = 3
@@ -334,9 +334,9 @@ Public Class frmFUNCIONARIO_DIGITAIS
         ' 16 is used for InnerRep and 17 for every other model, matching the filter in
         ' AtualizarGridViewDigitais.
         If Modelo = TModelo.InnerRep Then
-            tipoBiometria = "16"
+            tipoBiometria = TopData.TIPO_BIOMETRIA_INNERREP
         Else
-            tipoBiometria = "17"
+            tipoBiometria = TopData.TIPO_BIOMETRIA_INNERREPPLUS
         End If
 
         If optEXC_ULTIMO.Checked Then
@@ -366,7 +366,7 @@ Public Class frmFUNCIONARIO_DIGITAIS
     End Sub
 
     Private Sub AtualizarGridViewDigitais()
-        Dim _banco As New BancoDeDados
+        Dim banco As New BancoDeDados
         Dim sqlDigitais As New StringBuilder
 
         sqlDigitais.Append("SELECT f.n_pis, f.cpf, fd.id, fd.template_codigo, fd.template, fd.dedo ")
@@ -377,15 +377,15 @@ Public Class frmFUNCIONARIO_DIGITAIS
         sqlDigitais.Append(FuncionarioId)
 
         If (Modelo = TModelo.InnerRep) Then
-            sqlDigitais.Append(String.Format(" AND tipo_biometria = {0}", "16"))
+            sqlDigitais.Append(String.Format(" AND tipo_biometria = {0}", TopData.TIPO_BIOMETRIA_INNERREP))
         Else
-            sqlDigitais.Append(String.Format(" AND tipo_biometria = {0}", "17"))
+            sqlDigitais.Append(String.Format(" AND tipo_biometria = {0}", TopData.TIPO_BIOMETRIA_INNERREPPLUS))
         End If
 
         sqlDigitais.Append(" ORDER BY fd.dedo")
 
 
-        Using dadosDigital As DataTable = _banco.RetornaTabela(sqlDigitais.ToString())
+        Using dadosDigital As DataTable = banco.RetornaTabela(sqlDigitais.ToString())
             dadosDigital.Columns.Add("dedo_nome", GetType(String))
 
             ' convertendo valor do dedo de int para char para exibir letra
@@ -704,7 +704,7 @@ Public Class frmFUNCIONARIO_DIGITAIS
 
         Dim digitaisFuncionario As New FuncionariosDigitais
         ' 16 for InnerRep and 17 for every other model, as AtualizarGridViewDigitais filters.
-        digitaisFuncionario.SalvarDigital(temp, If(ehInnerRep, "16", "17"))
+        digitaisFuncionario.SalvarDigital(temp, If(ehInnerRep, TopData.TIPO_BIOMETRIA_INNERREP, TopData.TIPO_BIOMETRIA_INNERREPPLUS))
     End Sub
 
     Private Sub FinalizarComunicacaoScanner()
