@@ -10,7 +10,7 @@ Public Class frmENVIAR
     ''' This and the next field are separate InnerRepPlusSDK instances, so the InnerRepPlus and
     ''' InnerPonto4 models each keep their own.
     ''' </summary>
-    Private ReadOnly m_repRepPlus As New InnerRepPlusSDK
+    Private ReadOnly m_innerRepPlus As New InnerRepPlusSDK
     Private ReadOnly m_innerPonto4 As New InnerRepPlusSDK
     Private ReadOnly m_innerRepPlusV5 As New InnerRepPlus_V5
     Private ReadOnly m_innerRep As New InnerRepSdk
@@ -97,14 +97,14 @@ Public Class frmENVIAR
         DtFun.Columns.Add("teclado", GetType(Boolean))
 
         If Gerais.Modelo = Gerais.TModelo.InnerRepPlus Then
-            If Gerais.PortaComu > 0 Then m_repRepPlus.DefinirPortaComunicacao(Gerais.PortaComu)
-            m_repRepPlus.DefinirModeloRede(Gerais.TipoRede)
+            If Gerais.PortaComu > 0 Then m_innerRepPlus.DefinirPortaComunicacao(Gerais.PortaComu)
+            m_innerRepPlus.DefinirModeloRede(Gerais.TipoRede)
             ' With no responsible CPF the SDK is not called, and RetornoCMD is set to the non-zero
             ' value 1 instead.
             If String.IsNullOrEmpty(Gerais.CpfResponsavel) Then
                 RetornoCMD = 1
             Else
-                RetornoCMD = m_repRepPlus.DefinirParametrosComunicacao(Gerais.CpfResponsavel, Gerais.IpComunicacao, Gerais.ChaveComu, Gerais.DesativarICMP)
+                RetornoCMD = m_innerRepPlus.DefinirParametrosComunicacao(Gerais.CpfResponsavel, Gerais.IpComunicacao, Gerais.ChaveComu, Gerais.DesativarICMP)
             End If
         ElseIf Gerais.Modelo = Gerais.TModelo.InnerPonto4 Then
             If Gerais.PortaComu > 0 Then m_innerPonto4.DefinirPortaComunicacao(Gerais.PortaComu)
@@ -133,7 +133,7 @@ Public Class frmENVIAR
             ElseIf Gerais.Modelo = Gerais.TModelo.InnerRepPlusV5 Then
                 RetornoCMD = m_innerRepPlusV5.DefinirArquivoTLM(Gerais.CaminhoArquivoTLM)
             ElseIf Gerais.Modelo = Gerais.TModelo.InnerRepPlus Then
-                RetornoCMD = m_repRepPlus.DefinirArquivoTLM(Gerais.CaminhoArquivoTLM)
+                RetornoCMD = m_innerRepPlus.DefinirArquivoTLM(Gerais.CaminhoArquivoTLM)
             ElseIf Gerais.Modelo = Gerais.TModelo.InnerPonto4 Then
                 RetornoCMD = m_innerPonto4.DefinirArquivoTLM(Gerais.CaminhoArquivoTLM)
             End If
@@ -141,26 +141,26 @@ Public Class frmENVIAR
             ' Codes 1 to 3 stop the send with their reason. Any other non-zero code falls through
             ' to the checks after this block.
             Select Case RetornoCMD
-                Case 1
+                Case Gerais.ResultadoArquivoTLM.ArquivoNaoEncontrado
                     msgErro = String.Format(msgErro, "arquivo não encontrado.")
                     Gerais.Mensagem(msgErro, MsgBoxStyle.Exclamation)
                     Exit Sub
-                Case 2
+                Case Gerais.ResultadoArquivoTLM.InformarArquivoCFG
                     msgErro = String.Format(msgErro, "arquivo de configuração não informado")
                     Gerais.Mensagem(msgErro, MsgBoxStyle.Exclamation)
                     Exit Sub
-                Case 3
+                Case Gerais.ResultadoArquivoTLM.ErroLerArquivo
                     msgErro = String.Format(msgErro, "erro ao ler arquivo de configuração")
                     Gerais.Mensagem(msgErro, MsgBoxStyle.Exclamation)
                     Exit Sub
-                Case 0
+                Case Gerais.ResultadoArquivoTLM.Sucesso
                     'Envia para o equipamento o arquivo TLM
                     If Gerais.Modelo = Gerais.TModelo.InnerRep Then
                         RetornoCMD = m_innerRep.EnviarArquivoTLM
                     ElseIf Gerais.Modelo = Gerais.TModelo.InnerRepPlusV5 Then
                         RetornoCMD = m_innerRepPlusV5.EnviarArquivoTLM
                     ElseIf Gerais.Modelo = Gerais.TModelo.InnerRepPlus Then
-                        RetornoCMD = m_repRepPlus.EnviarArquivoTLM
+                        RetornoCMD = m_innerRepPlus.EnviarArquivoTLM
                     ElseIf Gerais.Modelo = Gerais.TModelo.InnerPonto4 Then
                         RetornoCMD = m_innerPonto4.EnviarArquivoTLM
                     End If
@@ -168,26 +168,26 @@ Public Class frmENVIAR
                     ' Codes 1 to 4 stop the send with their reason. Other non-zero codes fall
                     ' through to the checks below.
                     Select Case RetornoCMD
-                        Case 1
+                        Case Gerais.ResultadoComunicacao.Erro
                             msgErro = String.Format(msgErro, "erro na execução do comando.")
                             Gerais.Mensagem(msgErro, MsgBoxStyle.Exclamation)
                             Exit Sub
-                        Case 2
+                        Case Gerais.ResultadoComunicacao.TimeOut
                             msgErro = String.Format(msgErro, "tempo expirado.")
                             Gerais.Mensagem(msgErro, MsgBoxStyle.Exclamation)
                             Exit Sub
-                        Case 3
+                        Case Gerais.ResultadoComunicacao.Repouso
                             msgErro = String.Format(msgErro, "equipamento em repouso.")
                             Gerais.Mensagem(msgErro, MsgBoxStyle.Exclamation)
                             Exit Sub
-                        Case 4
+                        Case Gerais.ResultadoComunicacao.Aguardando
                             msgErro = String.Format(msgErro, "aguardando equipamento.")
                             Gerais.Mensagem(msgErro, MsgBoxStyle.Exclamation)
                             Exit Sub
                     End Select
             End Select
         End If
-        If (RetornoCMD = 6) Then
+        If (RetornoCMD = Gerais.ERRO_CPF_INVALIDO) Then
             'Cpf utilizado não possui permissão
             Gerais.Mensagem("CPF Utilizado para Comunicação Inválido", MsgBoxStyle.Exclamation)
             Exit Sub
@@ -231,12 +231,12 @@ Public Class frmENVIAR
                 ' If the request fails, CompararDadosEmpreg stays False and EnviarEmpregador is
                 ' later skipped. The failure is not reported, because DefinirEmpregador overwrites
                 ' RetornoCMD.
-                RetornoCMD = m_repRepPlus.SolicitarDadosEmpregador()
+                RetornoCMD = m_innerRepPlus.SolicitarDadosEmpregador()
                 If (RetornoCMD = 0) Then
                     CompararDadosEmpreg = CompararDadosEmpregador(emp_razao_social, emp_cnpj, emp_cei, rep_local)
                 End If
             End If
-            RetornoCMD = m_repRepPlus.DefinirEmpregador(emp_razao_social, emp_cnpj, emp_cei, emp_tipo_id)
+            RetornoCMD = m_innerRepPlus.DefinirEmpregador(emp_razao_social, emp_cnpj, emp_cei, emp_tipo_id)
         ElseIf Gerais.Modelo = Gerais.TModelo.InnerRepPlusV5 Then
             If Gerais.HabilitarEnvioUsb And Not Gerais.EnvioTcp Then
                 CompararDadosEmpreg = True
@@ -278,10 +278,10 @@ Public Class frmENVIAR
                 ' CompararDadosEmpregador found a difference; otherwise RetornoCMD keeps the 0
                 ' from DefinirLocal.
                 If Gerais.Modelo = Gerais.TModelo.InnerRepPlus AndAlso Gerais.EnvioTcp Then
-                    RetornoCMD = m_repRepPlus.DefinirLocal(rep_local)
+                    RetornoCMD = m_innerRepPlus.DefinirLocal(rep_local)
                     If (RetornoCMD = 0) Then
                         If (CompararDadosEmpreg) Then
-                            RetornoCMD = m_repRepPlus.EnviarEmpregador()
+                            RetornoCMD = m_innerRepPlus.EnviarEmpregador()
                         End If
                     Else
                         Gerais.Mensagem("Envio de dados de local" & vbNewLine & "Caracteres inválidos no local", MsgBoxStyle.Exclamation)
@@ -322,7 +322,7 @@ Public Class frmENVIAR
                 End If
                 ' Resets the SDK-side list before the employees below are added.
                 If Gerais.Modelo = Gerais.TModelo.InnerRepPlus Then
-                    m_repRepPlus.InicializarListaEmpregados()
+                    m_innerRepPlus.InicializarListaEmpregados()
                 ElseIf Gerais.Modelo = Gerais.TModelo.InnerPonto4 Then
                     m_innerPonto4.InicializarListaEmpregados()
                 ElseIf Gerais.Modelo = Gerais.TModelo.InnerRepPlusV5 Then
@@ -416,7 +416,7 @@ Public Class frmENVIAR
                     If Gerais.Modelo = Gerais.TModelo.InnerRepPlus Then
                         ' PIS goes to the InnerRepPlus and InnerRep models, and CPF goes to V5 and
                         ' InnerPonto4.
-                        RetornoCMD = m_repRepPlus.IncluirEmpregadosLista(nome, pis, cartao, cartao, cartao, nome_ex, senha, usa_bio)
+                        RetornoCMD = m_innerRepPlus.IncluirEmpregadosLista(nome, pis, cartao, cartao, cartao, nome_ex, senha, usa_bio)
                     ElseIf Gerais.Modelo = Gerais.TModelo.InnerRepPlusV5 Then
                         RetornoCMD = m_innerRepPlusV5.IncluirFuncionariosLista(nome, cpf, cartao, cartao, cartao, nome_ex, senha, usa_bio)
                     ElseIf Gerais.Modelo = Gerais.TModelo.InnerPonto4 Then
@@ -480,7 +480,7 @@ Public Class frmENVIAR
                 If Gerais.EnvioTcp Then
                     Select Case Gerais.Modelo
                         Case Gerais.TModelo.InnerRepPlus
-                            RetornoCMD = m_repRepPlus.EnviarListaCompletaEmpregados()
+                            RetornoCMD = m_innerRepPlus.EnviarListaCompletaEmpregados()
                         Case Gerais.TModelo.InnerRepPlusV5
                             RetornoCMD = m_innerRepPlusV5.EnviarListaCompletaFuncionarios()
                         Case Gerais.TModelo.InnerPonto4
@@ -503,17 +503,17 @@ Public Class frmENVIAR
                 senha_relogio = Gerais.SenhaRelogio.PadLeft(6, "0")
                 senha_bio = Gerais.SenhaBio.PadLeft(6, "0")
                 If Gerais.Modelo = Gerais.TModelo.InnerRepPlus Then
-                    RetornoCMD = m_repRepPlus.DefinirSenhas(senha_comu, senha_relogio, senha_bio)
+                    RetornoCMD = m_innerRepPlus.DefinirSenhas(senha_comu, senha_relogio, senha_bio)
                     If (RetornoCMD <> 0) Then
                         Gerais.Mensagem("Erro ao configurar senhas no REP", MsgBoxStyle.Exclamation)
                         Exit Sub
                     End If
-                    RetornoCMD = m_repRepPlus.DefinirLocal(rep_local.Trim)
+                    RetornoCMD = m_innerRepPlus.DefinirLocal(rep_local.Trim)
                     If RetornoCMD <> 0 Then
                         Gerais.Mensagem("Erro ao definir local do REP", MsgBoxStyle.Exclamation)
                         Exit Sub
                     End If
-                    RetornoCMD = m_repRepPlus.DefinirFormatoCartao(Gerais.RetornaFormatoBarra(Gerais.PadraoBarras), Gerais.DigitosCracha, Gerais.RetornaFormatoProximidade(Gerais.PadraoProximidade))
+                    RetornoCMD = m_innerRepPlus.DefinirFormatoCartao(Gerais.RetornaFormatoBarra(Gerais.PadraoBarras), Gerais.DigitosCracha, Gerais.RetornaFormatoProximidade(Gerais.PadraoProximidade))
                     If RetornoCMD <> 0 Then
                         Gerais.Mensagem("Erro ao definir formato de cartão do REP", MsgBoxStyle.Exclamation)
                         Exit Sub
@@ -577,7 +577,7 @@ Public Class frmENVIAR
                 ' The daylight saving call is made for every model, whether or not UsaHorarioVerao
                 ' is set.
                 If Gerais.Modelo = Gerais.TModelo.InnerRepPlus Then
-                    RetornoCMD = m_repRepPlus.DefinirHorarioVerao(DiaIniVerao, MesIniVerao, AnoIniVerao, HoraIniVerao, MinutoIniVerao, DiaFimVerao, MesFimVerao, AnoFimVerao, HoraFimVerao, MinutoFimVerao)
+                    RetornoCMD = m_innerRepPlus.DefinirHorarioVerao(DiaIniVerao, MesIniVerao, AnoIniVerao, HoraIniVerao, MinutoIniVerao, DiaFimVerao, MesFimVerao, AnoFimVerao, HoraFimVerao, MinutoFimVerao)
                 ElseIf Gerais.Modelo = Gerais.TModelo.InnerRepPlusV5 Then
                     RetornoCMD = m_innerRepPlusV5.DefinirHorarioVerao(DiaIniVerao, MesIniVerao, AnoIniVerao, HoraIniVerao, MinutoIniVerao, DiaFimVerao, MesFimVerao, AnoFimVerao, HoraFimVerao, MinutoFimVerao)
                 ElseIf Gerais.Modelo = Gerais.TModelo.InnerPonto4 Then
@@ -606,19 +606,19 @@ Public Class frmENVIAR
                 ' the network with retries.
                 If Gerais.Modelo = Gerais.TModelo.InnerRepPlus Then
                     If Gerais.HabilitarEnvioUsb And Not Gerais.EnvioTcp Then
-                        RetornoCMD = m_repRepPlus.GerarArquivoRB1(IdentificacaoEmpregador, m_caminhoDadosUsb, 15)
+                        RetornoCMD = m_innerRepPlus.GerarArquivoRB1(IdentificacaoEmpregador, m_caminhoDadosUsb, Gerais.TipoEnvioUsb.ConfiguracoesRep)
                         If RetornoCMD <> 0 Then
                             Gerais.Mensagem("Não foi possível gerar arquivo de Configurações", MsgBoxStyle.Exclamation)
                             Exit Sub
                         End If
 
-                        RetornoCMD = m_repRepPlus.GerarArquivoRB1(IdentificacaoEmpregador, m_caminhoDadosUsb, 1)
+                        RetornoCMD = m_innerRepPlus.GerarArquivoRB1(IdentificacaoEmpregador, m_caminhoDadosUsb, Gerais.TipoEnvioUsb.Empregador)
                         If RetornoCMD <> 0 Then
                             Gerais.Mensagem("Não foi possível gerar arquivo Empregador", MsgBoxStyle.Exclamation)
                             Exit Sub
                         End If
 
-                        RetornoCMD = m_repRepPlus.GerarArquivoRB1(IdentificacaoEmpregador, m_caminhoDadosUsb, 2)
+                        RetornoCMD = m_innerRepPlus.GerarArquivoRB1(IdentificacaoEmpregador, m_caminhoDadosUsb, Gerais.TipoEnvioUsb.Empregados)
                         If RetornoCMD <> 0 Then
                             Gerais.Mensagem("Não foi possível gerar arquivo de Funcionários", MsgBoxStyle.Exclamation)
                             Exit Sub
@@ -628,19 +628,19 @@ Public Class frmENVIAR
                     End If
                 ElseIf Gerais.Modelo = Gerais.TModelo.InnerRepPlusV5 Then
                     If Gerais.HabilitarEnvioUsb And Not Gerais.EnvioTcp Then
-                        RetornoCMD = m_innerRepPlusV5.GerarArquivoRB2(IdentificacaoEmpregador, m_caminhoDadosUsb, 38)
+                        RetornoCMD = m_innerRepPlusV5.GerarArquivoRB2(IdentificacaoEmpregador, m_caminhoDadosUsb, Gerais.TipoEnvioUsb.ConfiguracoesRepV5)
                         If RetornoCMD <> 0 Then
                             Gerais.Mensagem("Não foi possível gerar arquivo de Configurações", MsgBoxStyle.Exclamation)
                             Exit Sub
                         End If
 
-                        RetornoCMD = m_innerRepPlusV5.GerarArquivoRB2(IdentificacaoEmpregador, m_caminhoDadosUsb, 40)
+                        RetornoCMD = m_innerRepPlusV5.GerarArquivoRB2(IdentificacaoEmpregador, m_caminhoDadosUsb, Gerais.TipoEnvioUsb.EmpregadorV5)
                         If RetornoCMD <> 0 Then
                             Gerais.Mensagem("Não foi possível gerar arquivo Empregador", MsgBoxStyle.Exclamation)
                             Exit Sub
                         End If
 
-                        RetornoCMD = m_innerRepPlusV5.GerarArquivoRB2(IdentificacaoEmpregador, m_caminhoDadosUsb, 42)
+                        RetornoCMD = m_innerRepPlusV5.GerarArquivoRB2(IdentificacaoEmpregador, m_caminhoDadosUsb, Gerais.TipoEnvioUsb.EmpregadosV5)
                         If RetornoCMD <> 0 Then
                             Gerais.Mensagem("Não foi possível gerar arquivo de Funcionários", MsgBoxStyle.Exclamation)
                             Exit Sub
@@ -650,19 +650,19 @@ Public Class frmENVIAR
                     End If
                 ElseIf Gerais.Modelo = Gerais.TModelo.InnerPonto4 Then
                     If Gerais.HabilitarEnvioUsb And Not Gerais.EnvioTcp Then
-                        RetornoCMD = m_innerPonto4.GerarArquivoRB1(IdentificacaoEmpregador, m_caminhoDadosUsb, 15)
+                        RetornoCMD = m_innerPonto4.GerarArquivoRB1(IdentificacaoEmpregador, m_caminhoDadosUsb, Gerais.TipoEnvioUsb.ConfiguracoesRep)
                         If RetornoCMD <> 0 Then
                             Gerais.Mensagem("Não foi possível gerar arquivo de Configurações", MsgBoxStyle.Exclamation)
                             Exit Sub
                         End If
 
-                        RetornoCMD = m_innerPonto4.GerarArquivoRB1(IdentificacaoEmpregador, m_caminhoDadosUsb, 1)
+                        RetornoCMD = m_innerPonto4.GerarArquivoRB1(IdentificacaoEmpregador, m_caminhoDadosUsb, Gerais.TipoEnvioUsb.Empregador)
                         If RetornoCMD <> 0 Then
                             Gerais.Mensagem("Não foi possível gerar arquivo Empregador", MsgBoxStyle.Exclamation)
                             Exit Sub
                         End If
 
-                        RetornoCMD = m_innerPonto4.GerarArquivoRB1(IdentificacaoEmpregador, m_caminhoDadosUsb, 2)
+                        RetornoCMD = m_innerPonto4.GerarArquivoRB1(IdentificacaoEmpregador, m_caminhoDadosUsb, Gerais.TipoEnvioUsb.Empregados)
                         If RetornoCMD <> 0 Then
                             Gerais.Mensagem("Não foi possível gerar arquivo de Funcionários", MsgBoxStyle.Exclamation)
                             Exit Sub
@@ -711,9 +711,9 @@ Public Class frmENVIAR
     Private Function EnviarConfiguracoesInnerRepPlus() As Integer
         Dim RetornoCMD As Integer
         For i As Integer = 1 To 10
-            RetornoCMD = m_repRepPlus.EnviarConfiguracoesGerais()
+            RetornoCMD = m_innerRepPlus.EnviarConfiguracoesGerais()
             If RetornoCMD = 0 Then
-                RetornoCMD = m_repRepPlus.EnviarAjusteBiometrico()
+                RetornoCMD = m_innerRepPlus.EnviarAjusteBiometrico()
             End If
             If RetornoCMD = 0 Then
                 Exit For
@@ -797,12 +797,12 @@ Public Class frmENVIAR
     ''' </summary>
     Private Sub ConfigurarAjusteBiometrico()
         If (Gerais.configuracoesBiometriaInner.BiometriaSelecionada = Gerais.TipoBiometria.Nitgen) Then
-            If (m_repRepPlus.DefinirAjusteBiometricoNitgen(Gerais.configuracoesBiometriaInner.CapturaAdaptativa, Gerais.configuracoesBiometriaInner.FiltroDigitalLatente, Gerais.configuracoesBiometriaInner.Identificacao,
+            If (m_innerRepPlus.DefinirAjusteBiometricoNitgen(Gerais.configuracoesBiometriaInner.CapturaAdaptativa, Gerais.configuracoesBiometriaInner.FiltroDigitalLatente, Gerais.configuracoesBiometriaInner.Identificacao,
                                                              Gerais.configuracoesBiometriaInner.Verificacao, Gerais.configuracoesBiometriaInner.TimeOut, Gerais.configuracoesBiometriaInner.Lfd) <> 0) Then
                 Gerais.Mensagem("Erro ao enviar configurações de biometria.", MsgBoxStyle.Critical)
             End If
         Else
-            If (m_repRepPlus.DefinirAjusteBiometricoLC(Gerais.configuracoesBiometriaInner.Identificacao, Gerais.configuracoesBiometriaInner.TimeOut, Gerais.configuracoesBiometriaInner.DuplicarDedo) <> 0) Then
+            If (m_innerRepPlus.DefinirAjusteBiometricoLC(Gerais.configuracoesBiometriaInner.Identificacao, Gerais.configuracoesBiometriaInner.TimeOut, Gerais.configuracoesBiometriaInner.DuplicarDedo) <> 0) Then
                 Gerais.Mensagem("Erro ao enviar configurações de biometria.", MsgBoxStyle.Critical)
             End If
         End If
@@ -843,18 +843,18 @@ Public Class frmENVIAR
     Private Function CompararDadosEmpregador(ByVal emp_razao_social As String, ByVal emp_cnpj As String, ByVal emp_cei As String, ByVal rep_local As String) As Boolean
         CompararDadosEmpregador = False
         If (Gerais.Modelo = Gerais.TModelo.InnerRepPlus) Then
-            If (Not m_repRepPlus.LerLocal = rep_local.ToUpper) Then
+            If (Not m_innerRepPlus.LerLocal = rep_local.ToUpper) Then
                 CompararDadosEmpregador = True
             End If
-            If (Not m_repRepPlus.LerRazaoSocial = emp_razao_social.ToUpper) Then
+            If (Not m_innerRepPlus.LerRazaoSocial = emp_razao_social.ToUpper) Then
                 CompararDadosEmpregador = True
             End If
             If Not (emp_cei = String.Empty) Then
-                If (Not m_repRepPlus.LerCEI = emp_cei.ToUpper) Then
+                If (Not m_innerRepPlus.LerCEI = emp_cei.ToUpper) Then
                     CompararDadosEmpregador = True
                 End If
             End If
-            If (Not m_repRepPlus.LerCNPJ = emp_cnpj.ToUpper) Then
+            If (Not m_innerRepPlus.LerCNPJ = emp_cnpj.ToUpper) Then
                 CompararDadosEmpregador = True
             End If
         ElseIf Gerais.Modelo = Gerais.TModelo.InnerRepPlusV5 Then
@@ -920,16 +920,16 @@ Public Class frmENVIAR
     End Sub
 
     Private Sub EnviarDataHoraInnerRepPlus()
-        If Gerais.PortaComu > 0 Then m_repRepPlus.DefinirPortaComunicacao(Gerais.PortaComu)
-        m_repRepPlus.DefinirModeloRede(Gerais.TipoRede)
+        If Gerais.PortaComu > 0 Then m_innerRepPlus.DefinirPortaComunicacao(Gerais.PortaComu)
+        m_innerRepPlus.DefinirModeloRede(Gerais.TipoRede)
         If String.IsNullOrEmpty(Gerais.CpfResponsavel) Then
             Gerais.Mensagem("CPF Utilizado para Comunicação Inválido", MsgBoxStyle.Exclamation)
             Exit Sub
         End If
 
-        Dim RetornoCMD = m_repRepPlus.DefinirParametrosComunicacao(Gerais.CpfResponsavel, Gerais.IpComunicacao,
+        Dim RetornoCMD = m_innerRepPlus.DefinirParametrosComunicacao(Gerais.CpfResponsavel, Gerais.IpComunicacao,
                                                                Gerais.ChaveComu, Gerais.DesativarICMP)
-        If (RetornoCMD = 6) Then
+        If (RetornoCMD = Gerais.ERRO_CPF_INVALIDO) Then
             'Cpf utilizado não possui permissão
             Gerais.Mensagem("CPF Utilizado para Comunicação Inválido", MsgBoxStyle.Exclamation)
             Exit Sub
@@ -939,7 +939,7 @@ Public Class frmENVIAR
             Exit Sub
         End If
 
-        RetornoCMD = m_repRepPlus.EnviarRelogio
+        RetornoCMD = m_innerRepPlus.EnviarRelogio
         If RetornoCMD <> 0 Then
             Gerais.Mensagem("Não foi possível conectar com o equipamento", MsgBoxStyle.Exclamation)
             Exit Sub
@@ -958,7 +958,7 @@ Public Class frmENVIAR
 
         Dim RetornoCMD = m_innerPonto4.DefinirParametrosComunicacao(Gerais.CpfResponsavel, Gerais.IpComunicacao,
                                                                Gerais.ChaveComu, Gerais.DesativarICMP)
-        If (RetornoCMD = 6) Then
+        If (RetornoCMD = Gerais.ERRO_CPF_INVALIDO) Then
             'Cpf utilizado não possui permissão
             Gerais.Mensagem("CPF Utilizado para Comunicação Inválido", MsgBoxStyle.Exclamation)
             Exit Sub
@@ -981,16 +981,16 @@ Public Class frmENVIAR
     ''' Shows a message and returns False on any failure, including a V5 firmware on this model.
     ''' </summary>
     Private Function DefinirParametrosComunicacaoInnerRepPlus() As Boolean
-        If Gerais.PortaComu > 0 Then m_repRepPlus.DefinirPortaComunicacao(Gerais.PortaComu)
-        m_repRepPlus.DefinirModeloRede(Gerais.TipoRede)
+        If Gerais.PortaComu > 0 Then m_innerRepPlus.DefinirPortaComunicacao(Gerais.PortaComu)
+        m_innerRepPlus.DefinirModeloRede(Gerais.TipoRede)
         If String.IsNullOrEmpty(Gerais.CpfResponsavel) Then
             Gerais.Mensagem("CPF Utilizado para Comunicação Inválido", MsgBoxStyle.Exclamation)
             Return False
         End If
 
-        Dim RetornoCMD = m_repRepPlus.DefinirParametrosComunicacao(Gerais.CpfResponsavel, Gerais.IpComunicacao,
+        Dim RetornoCMD = m_innerRepPlus.DefinirParametrosComunicacao(Gerais.CpfResponsavel, Gerais.IpComunicacao,
                                                                Gerais.ChaveComu, Gerais.DesativarICMP)
-        If (RetornoCMD = 6) Then
+        If (RetornoCMD = Gerais.ERRO_CPF_INVALIDO) Then
             'Cpf utilizado não possui permissão
             Gerais.Mensagem("CPF Utilizado para Comunicação Inválido", MsgBoxStyle.Exclamation)
             Return False
@@ -1000,7 +1000,7 @@ Public Class frmENVIAR
             Return False
         End If
 
-        Dim result = m_repRepPlus.SolicitarInformacoesRep()
+        Dim result = m_innerRepPlus.SolicitarInformacoesRep()
         ' Polls until the device answers. A result of 0 ends the loop and 1 is a network error.
         ' Any other positive code repeats after 300 ms, with no limit on attempts.
         While result > 0
@@ -1009,10 +1009,10 @@ Public Class frmENVIAR
                 Return False
             End If
             System.Threading.Thread.Sleep(300)
-            result = m_repRepPlus.SolicitarInformacoesRep()
+            result = m_innerRepPlus.SolicitarInformacoesRep()
         End While
 
-        Dim versaoFirmware = m_repRepPlus.LerVersaoFirmware()
+        Dim versaoFirmware = m_innerRepPlus.LerVersaoFirmware()
         ' The first character of the firmware version is compared as a string. "4.2" passes, while
         ' "5.0" or an empty version is refused as a V5 device.
         If (String.IsNullOrEmpty(versaoFirmware) OrElse versaoFirmware.Substring(0, 1) >= "5") Then
@@ -1033,7 +1033,7 @@ Public Class frmENVIAR
 
         Dim RetornoCMD = m_innerPonto4.DefinirParametrosComunicacao(Gerais.CpfResponsavel, Gerais.IpComunicacao,
                                                                Gerais.ChaveComu, Gerais.DesativarICMP)
-        If (RetornoCMD = 6) Then
+        If (RetornoCMD = Gerais.ERRO_CPF_INVALIDO) Then
             'Cpf utilizado não possui permissão
             Gerais.Mensagem("CPF Utilizado para Comunicação Inválido", MsgBoxStyle.Exclamation)
             Return False
@@ -1182,7 +1182,7 @@ Public Class frmENVIAR
                 Exit Sub
             End If
 
-            Dim RetornoCMD = m_repRepPlus.SolicitarDadosEmpregador()
+            Dim RetornoCMD = m_innerRepPlus.SolicitarDadosEmpregador()
 
             Cursor.Current = Cursors.Default
             If RetornoCMD <> 0 Then
@@ -1192,9 +1192,9 @@ Public Class frmENVIAR
 
             ' An empty CNPJ on the device marks a first send. The message warns that the reader
             ' standard cannot be changed after it, so the user must confirm.
-            If (String.IsNullOrWhiteSpace(m_repRepPlus.LerCNPJ())) Then
-                Dim modelo = Gerais.RetornarNomeFormatoPadrao(Gerais.PadraoBarras)
-                Dim msg = "O padrão do leitor de proximidade não poderá ser alterado após o primeiro envio. Tem certeza que deseja enviar o padrão " + modelo + "?"
+            If (String.IsNullOrWhiteSpace(m_innerRepPlus.LerCNPJ())) Then
+                Dim nomePadrao = Gerais.RetornarNomeFormatoPadrao(Gerais.PadraoBarras)
+                Dim msg = "O padrão do leitor de proximidade não poderá ser alterado após o primeiro envio. Tem certeza que deseja enviar o padrão " + nomePadrao + "?"
 
                 If (MsgBox(msg, MsgBoxStyle.YesNo Or MsgBoxStyle.Question) <> MsgBoxResult.Yes) Then
                     Exit Sub
@@ -1216,8 +1216,8 @@ Public Class frmENVIAR
             End If
 
             If (String.IsNullOrWhiteSpace(m_innerRepPlusV5.LerCNPJ())) Then
-                Dim modelo = Gerais.RetornarNomeFormatoPadrao(Gerais.PadraoBarras)
-                Dim msg = "O padrão do leitor de proximidade não poderá ser alterado após o primeiro envio. Tem certeza que deseja enviar o padrão " + modelo + "?"
+                Dim nomePadrao = Gerais.RetornarNomeFormatoPadrao(Gerais.PadraoBarras)
+                Dim msg = "O padrão do leitor de proximidade não poderá ser alterado após o primeiro envio. Tem certeza que deseja enviar o padrão " + nomePadrao + "?"
 
                 If (MsgBox(msg, MsgBoxStyle.YesNo Or MsgBoxStyle.Question) <> MsgBoxResult.Yes) Then
                     Exit Sub
@@ -1239,8 +1239,8 @@ Public Class frmENVIAR
             End If
 
             If (String.IsNullOrWhiteSpace(m_innerPonto4.LerCNPJ())) Then
-                Dim modelo = Gerais.RetornarNomeFormatoPadrao(Gerais.PadraoBarras)
-                Dim msg = "O padrão do leitor de proximidade não poderá ser alterado após o primeiro envio. Tem certeza que deseja enviar o padrão " + modelo + "?"
+                Dim nomePadrao = Gerais.RetornarNomeFormatoPadrao(Gerais.PadraoBarras)
+                Dim msg = "O padrão do leitor de proximidade não poderá ser alterado após o primeiro envio. Tem certeza que deseja enviar o padrão " + nomePadrao + "?"
 
                 If (MsgBox(msg, MsgBoxStyle.YesNo Or MsgBoxStyle.Question) <> MsgBoxResult.Yes) Then
                     Exit Sub
