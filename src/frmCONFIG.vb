@@ -20,8 +20,8 @@ Public Class frmCONFIG
         btnVERAO_DATA_FIM.Enabled = chkHABILITAR_VERAO.Checked
         mskVERAO_HORA_FIM.Enabled = chkHABILITAR_VERAO.Checked
 
-        ' SalvaDados skips the DST fields while DST is off, so clearing them here does not erase
-        ' the stored dates.
+        ' SalvaDados skips the DST fields while DST is off, so the cleared fields are never parsed
+        ' or copied into Gerais.
         If chkHABILITAR_VERAO.Checked = False Then
             mskVERAO_DATA_INI.Text = ""
             mskVERAO_HORA_INI.Text = ""
@@ -102,9 +102,9 @@ Public Class frmCONFIG
         cboModelo.DisplayMember = "descricao"
         cboModelo.ValueMember = "id"
 
-        Dim tabela1 As New DataTable
+        Dim tabelaTiposRede As New DataTable
 
-        With tabela1
+        With tabelaTiposRede
             .Columns.Add("id", GetType(Byte))
             .Columns.Add("descricao", GetType(String))
 
@@ -112,7 +112,7 @@ Public Class frmCONFIG
             .Rows.Add(1, "Remota")
         End With
 
-        cboTIPO_REDE.DataSource = tabela1
+        cboTIPO_REDE.DataSource = tabelaTiposRede
         cboTIPO_REDE.DisplayMember = "descricao"
         cboTIPO_REDE.ValueMember = "id"
 
@@ -208,7 +208,7 @@ Public Class frmCONFIG
         ' 0, so a format set earlier would be lost.
         cboModelo.SelectedValue = CByte(Gerais.Modelo)
 
-        If CByte(cboModelo.SelectedValue) = 1 Or CByte(cboModelo.SelectedValue) = 2 Then
+        If CByte(cboModelo.SelectedValue) = TModelo.InnerRepPlus Or CByte(cboModelo.SelectedValue) = TModelo.InnerRepPlusV5 Then
             chkENVIO_USB.Visible = True
             chkENVIO_USB.Checked = Gerais.HabilitarEnvioUsb
         End If
@@ -249,7 +249,7 @@ Public Class frmCONFIG
 
         txtLFD.Value = configuracoesBiometriaInner.Lfd
 
-        If configuracoesBiometriaInner.BiometriaSelecionada = 0 Then
+        If configuracoesBiometriaInner.BiometriaSelecionada = TipoBiometria.Nitgen Then
 
             txtIDENTIFICACAO.Value = configuracoesBiometriaInner.Identificacao
             txtTIMEOUT.Value = configuracoesBiometriaInner.TimeOut
@@ -412,7 +412,7 @@ Public Class frmCONFIG
 
             ' Models 1, 2 and 3 need at least 11 digits in the CPF once the mask characters are
             ' stripped.
-            If (CByte(cboModelo.SelectedValue) = 1 Or CByte(cboModelo.SelectedValue) = 2 Or CByte(cboModelo.SelectedValue) = 3) AndAlso Somente_Numeros(mskCPF.Text).Length < 11 Then
+            If (CByte(cboModelo.SelectedValue) = TModelo.InnerRepPlus Or CByte(cboModelo.SelectedValue) = TModelo.InnerRepPlusV5 Or CByte(cboModelo.SelectedValue) = TModelo.InnerPonto4) AndAlso Somente_Numeros(mskCPF.Text).Length < 11 Then
                 MsgBox("Preencha o cpf do responsável corretamente", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
                 tabPRINCIPAL.SelectedTab = tbpSEGURANCA
                 mskCPF.Focus()
@@ -421,7 +421,7 @@ Public Class frmCONFIG
             End If
 
             ' Index 5 is TLM in both badge lists, so a TLM format needs a configuration file path.
-            If cboPADRAO_CRACHA.SelectedIndex = 5 OrElse cboPADRAO_CRACHA.SelectedIndex = 5 Then
+            If cboPADRAO_CRACHA.SelectedIndex = TPadraoCracha.TLM OrElse cboPADRAO_CRACHA.SelectedIndex = TPadraoBarras.TLM Then
                 If String.IsNullOrEmpty(txtARQUIVO_CONFIGURACAO_TLM.Text) Then
                     MsgBox("Preencha o caminho do arquivo TLM", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
                     tabPRINCIPAL.SelectedTab = tbpENTRADA_DADOS
@@ -511,8 +511,8 @@ Public Class frmCONFIG
 
         Gerais.UsaHorarioVerao = chkHABILITAR_VERAO.Checked
 
-        ' DST dates and times are written only when enabled, so the stored values stay as they
-        ' were when DST is turned off.
+        ' DST dates and times are copied into Gerais only when enabled; with DST off,
+        ' Gerais.SalvaDados writes placeholder dates to the .ini.
         If chkHABILITAR_VERAO.Checked Then
             Gerais.VeraoDataIni = CDate(mskVERAO_DATA_INI.Text)
             Gerais.VeraoHoraIni = mskVERAO_HORA_INI.Text
@@ -541,7 +541,7 @@ Public Class frmCONFIG
         configuracoesBiometriaInner.Verificacao = Convert.ToInt32(txtVERIFICACAO.Value)
         configuracoesBiometriaInner.Lfd = Convert.ToInt32(txtLFD.Value)
 
-        If configuracoesBiometriaInner.BiometriaSelecionada = 0 Then
+        If configuracoesBiometriaInner.BiometriaSelecionada = TipoBiometria.Nitgen Then
 
             configuracoesBiometriaInner.Identificacao = Convert.ToInt32(txtIDENTIFICACAO.Value)
             configuracoesBiometriaInner.TimeOut = Convert.ToInt32(txtTIMEOUT.Value)
@@ -684,14 +684,14 @@ Public Class frmCONFIG
     End Sub
 
     ''' <summary>
-    ''' This handler runs once when cboFuso is bound during load. If a copy is pending, it selects
-    ''' the saved zone and clears the copy. Setting SelectedIndex re-enters this handler, which then
-    ''' takes the else branch and writes FusoHorario from the combo. A saved value of zero counts as
-    ''' nothing pending.
+    ''' When cboFuso is bound during load with a copy pending, this handler selects the saved zone
+    ''' and clears the copy; the call that setting SelectedIndex re-enters sets the same index again.
+    ''' On later changes the else branch writes FusoHorario from the combo. A saved value of zero
+    ''' counts as nothing pending.
     ''' </summary>
     Private Sub cboFuso_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboFuso.SelectedIndexChanged
-        ' Only model index 2 keeps a chosen time zone. Every other model is forced back to
-        ' Brasilia whenever the combo changes.
+        ' Models other than index 2 are set to Brasilia first; the else branch below still writes
+        ' the combo's zone.
         If cboModelo.SelectedIndex <> 2 Then
             FusoHorario = TFusoHorario.Brasilia
         End If
@@ -755,7 +755,7 @@ Public Class frmCONFIG
     ''' </summary>
     Private Sub LinkLabel1_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
 
-        If configuracoesBiometriaInner.BiometriaSelecionada = 0 Then
+        If configuracoesBiometriaInner.BiometriaSelecionada = TipoBiometria.Nitgen Then
 
             txtIDENTIFICACAO.Value = 8
             chkCAPTURA_ADAPTATIVA.Checked = True
@@ -784,7 +784,7 @@ Public Class frmCONFIG
             Exit Sub
         End If
 
-        If configuracoesBiometriaInner.BiometriaSelecionada = 0 Then
+        If configuracoesBiometriaInner.BiometriaSelecionada = TipoBiometria.Nitgen Then
 
             chkDEDO_DUPLICADO.Enabled = False
             chkCAPTURA_ADAPTATIVA.Enabled = True
@@ -889,9 +889,9 @@ Public Class frmCONFIG
         End If
 
         Dim ret As Integer = inner.DefinirParametrosComunicacao(Gerais.CpfResponsavel, Gerais.IpComunicacao, Gerais.ChaveComu, Gerais.DesativarICMP)
-        ' Return code 6 is reported as an invalid CPF, and any other nonzero code as a generic
+        ' ERRO_CPF_INVALIDO is reported as an invalid CPF, and any other nonzero code as a generic
         ' parameter error.
-        If ret = 6 Then
+        If ret = ERRO_CPF_INVALIDO Then
             Gerais.Mensagem("CPF Utilizado para Comunicação Inválido", MsgBoxStyle.Exclamation)
             Return False
         ElseIf ret <> 0 Then
