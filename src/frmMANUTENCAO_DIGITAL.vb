@@ -24,7 +24,7 @@ Public Class frmMANUTENCAO_DIGITAL
     Public Sub New()
         InitializeComponent()
 
-        m_topdata = New Innerrep.TopData()
+        m_topdata = New TopData()
     End Sub
 
 #End Region

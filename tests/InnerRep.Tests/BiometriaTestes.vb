@@ -1,5 +1,5 @@
 ''' <summary>
-''' Fingerprint templates on the clock (issue 5): the maintenance screen's list, send, receive,
+''' Fingerprint templates on the clock: the maintenance screen's list, send, receive,
 ''' delete and cancel for the four models, and the TopData rules they rest on, against the
 ''' simulated clock at loopback and a test database.
 ''' </summary>
